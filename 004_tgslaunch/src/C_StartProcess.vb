@@ -1,0 +1,71 @@
+Imports System.Windows.Forms
+
+Public Class C_StartProcess
+
+    ''' <summary>
+    ''' With ShowMsg False, a failure only shows up in the False result and no message box appears.
+    ''' </summary>
+    Public Function StartProcess(ByVal ProcessPath As String, _
+                                 Optional ByVal ProcessState As ProcessWindowStyle = ProcessWindowStyle.Normal, _
+                                 Optional ByVal ShowMsg As Boolean = True) As Boolean
+        Dim p As New Process()
+
+        Try
+            With p
+                .StartInfo.FileName = ProcessPath             ' The file to start running
+                .StartInfo.WindowStyle = ProcessState         ' Specify the way the window should look at startup
+                .Start()
+            End With
+            ' The result stays at the Boolean default False unless Start returns without throwing.
+            StartProcess = True
+        Catch ex As Exception
+            If ShowMsg = True Then
+                Dim errMessage As New System.Text.StringBuilder()
+                With errMessage
+                    .Length = 0
+                    .Append("Unable to start process ")
+                    .Append(ProcessPath)
+                    .Append(vbCrLf)
+                    .Append(vbCrLf)
+                    .Append("Error: ")
+                    .Append(ex.Message)
+                    DisplayError(.ToString, "Error")
+                End With
+            End If
+        End Try
+    End Function
+
+    Public Function WebSiteIsAvailable(ByVal linkText As String, _
+                                       Optional ByVal ShowMsg As Boolean = True) As Boolean
+        ' The Uri is built before the Try, so an empty or malformed linkText throws to the caller
+        ' rather than returning False.
+        Dim link As New Uri(linkText)
+        Try
+            Dim wr As Net.WebRequest = Net.WebRequest.Create(link)
+            ' Any exception here counts as no response, including an HTTP error status, which
+            ' GetResponse raises as a WebException.
+            Dim response As Net.WebResponse = wr.GetResponse()
+            WebSiteIsAvailable = True
+        Catch ex As Exception
+            WebSiteIsAvailable = False
+            If ShowMsg = True Then
+                Dim errMessage As New System.Text.StringBuilder()
+                With errMessage
+                    .Length = 0
+                    .Append("No response from website ")
+                    .Append(linkText)
+                    .Append(vbCrLf)
+                    .Append(vbCrLf)
+                    .Append("(Are you connected to the Internet?!?)")
+                    MessageBox.Show(.ToString, "No Response", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                End With
+            End If
+        End Try
+
+    End Function
+
+    Public Sub DisplayError(ByVal ErrMsg As String, Optional ByVal ErrTitle As String = "Error")
+        MessageBox.Show(ErrMsg, ErrTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ErrMsg = ""
+    End Sub
+End Class
