@@ -1,4 +1,4 @@
-Imports belneza_stringbuilder
+Imports tgs_stringbuilder
 
 ''' <summary>
 ''' Holds no state besides two constants, so one instance can be shared by any number of callers.

@@ -53,10 +53,10 @@ Public Class F_About
     Private Sub lnkWebSite_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkWebSite.LinkClicked
         ' The page address is built from the label text, so that text must stay a bare host with
         ' no trailing slash.
-        Dim ows As New belneza_openwebsite.C_OpenWebSite(Me.lnkWebSite.Text + "/dbexpose.htm", True, True)
+        OpenWebsite(Me.lnkWebSite.Text + "/dbexpose.htm")
     End Sub
     Private Sub pic2GS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pic2GS.Click
-        Dim ows As New belneza_openwebsite.C_OpenWebSite(Me.lnkWebSite.Text, True, True)
+        OpenWebsite(Me.lnkWebSite.Text)
     End Sub
     Private Sub picClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picClose.Click
         Me.Close()

@@ -1,0 +1,74 @@
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs a test's form code on a thread of its own and answers the modal dialogs it opens.
+''' </summary>
+Friend Module UI
+
+    ''' <summary>What each modal dialog said (its title, then its text), in order.</summary>
+    Friend ReadOnly Dialogs As New List(Of String)
+
+    ''' <summary>The answers given to the next dialogs, in order; then OK.</summary>
+    Friend ReadOnly Answers As New Queue(Of DialogResult)
+
+    ''' <summary>Runs Work on an STA thread with a modal-dialog watcher; rethrows its failure.</summary>
+    Friend Sub Run(ByVal Work As Action)
+        Dim oFailure As Exception = Nothing
+        Dialogs.Clear()
+        Dim oThread As New Thread(
+            Sub()
+                Dim oTimer As New System.Windows.Forms.Timer With {.Interval = 100}
+                AddHandler oTimer.Tick, AddressOf AnswerDialogs
+                oTimer.Start()
+                Try
+                    Work()
+                Catch ex As Exception
+                    oFailure = ex
+                Finally
+                    oTimer.Dispose()
+                    For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList
+                        oForm.Dispose()
+                    Next
+                End Try
+            End Sub)
+        oThread.SetApartmentState(ApartmentState.STA)
+        oThread.Start()
+        oThread.Join()
+        Answers.Clear()
+        If oFailure IsNot Nothing Then Throw New Exception(oFailure.Message, oFailure)
+    End Sub
+
+    ''' <summary>Lets the form's queued messages run.</summary>
+    Friend Sub Pump()
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Next
+    End Sub
+
+    ''' <summary>The last dialog's title and text, or "" when none opened.</summary>
+    Friend Function LastDialog() As String
+        If Dialogs.Count = 0 Then Return ""
+        Return Dialogs(Dialogs.Count - 1)
+    End Function
+
+    Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList
+            If oForm.Modal AndAlso oForm.Visible Then
+                Dialogs.Add(oForm.Text & ": " & DialogText(oForm))
+                oForm.DialogResult = If(Answers.Count > 0, Answers.Dequeue, DialogResult.OK)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>A message box's text (Mono keeps it in a field), else the text of its controls.</summary>
+    Private Function DialogText(ByVal oForm As Form) As String
+        Dim oField As FieldInfo = oForm.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+        If oField IsNot Nothing Then Return CStr(oField.GetValue(oForm))
+        Return String.Join(" ", oForm.Controls.Cast(Of Control).Select(Function(c) c.Text))
+    End Function
+
+End Module
