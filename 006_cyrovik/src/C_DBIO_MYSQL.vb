@@ -938,10 +938,10 @@ Public Class C_DBIO_MYSQL
     Friend Function SQL_AllTableSelect() As String
 
         ' Returns the query that selects the names of all base tables
-        ' visible through the current connection.
+        ' in the current connection's database.
 
         Return _
-        "SELECT TABLE_NAME FROM   INFORMATION_SCHEMA.Tables WHERE  TABLE_TYPE = 'BASE TABLE'"
+        "SELECT TABLE_NAME FROM   INFORMATION_SCHEMA.Tables WHERE  TABLE_TYPE = 'BASE TABLE' AND TABLE_SCHEMA = DATABASE()"
 
     End Function
 

@@ -1099,11 +1099,11 @@ Partial Public Class F_MDIMain
             DBCommand = New MySqlCommand
 
             DBCommand = MySQL_DBConn.CreateCommand
-            ' The filter is on TABLE_NAME alone, with no schema condition. A table name that
-            ' exists in several databases on the server therefore lists the columns of each. The
-            ' name goes in as a parameter rather than being spliced into the SQL text.
-            DBCommand.CommandText = "SELECT COLUMN_NAME FROM   INFORMATION_SCHEMA.Columns WHERE  TABLE_NAME = @TableName"
+            ' The filter is on TABLE_NAME in the database chosen in the combo box. The names go
+            ' in as parameters rather than being spliced into the SQL text.
+            DBCommand.CommandText = "SELECT COLUMN_NAME FROM   INFORMATION_SCHEMA.Columns WHERE  TABLE_NAME = @TableName AND TABLE_SCHEMA = @Schema"
             DBCommand.Parameters.AddWithValue("@TableName", TableName)
+            DBCommand.Parameters.AddWithValue("@Schema", cmbMySQL_Databases.Text)
 
             FullNames.Load(DBCommand.ExecuteReader)
 
