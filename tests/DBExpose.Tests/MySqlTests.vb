@@ -14,8 +14,8 @@ Public Class MySqlTests
              "CREATE TABLE Orders (order_id INT PRIMARY KEY, name VARCHAR(40), price INT)",
              "INSERT INTO Orders VALUES (1, 'a', 1), (2, 'b', 5), (3, 'c', 9), (4, 'd', 7)",
              "CREATE TABLE customers (customer_id INT PRIMARY KEY)", "CREATE TABLE Bills (bill_id INT)")
-        Exec("dbexpose_work", "DROP TABLE IF EXISTS work_tasks, customers", "CREATE TABLE customers (cust_no INT)",
-             "CREATE TABLE work_tasks (task_id INT PRIMARY KEY, `Due Date` VARCHAR(20))")
+        Exec("dbexpose_work", "DROP TABLE IF EXISTS `work tasks`, customers", "CREATE TABLE customers (cust_no INT)",
+             "CREATE TABLE `work tasks` (task_id INT PRIMARY KEY, `Due Date` VARCHAR(20))")
         Directory.CreateDirectory(Path.GetDirectoryName(SETTINGS_FILE))
         File.WriteAllLines(SETTINGS_FILE, {"LastDBTabIndex=3", "RememberMySQLPassword=0", "Print=0"})
     End Sub
@@ -37,7 +37,7 @@ Public Class MySqlTests
 
                    oMain.cmbMySQL_Databases.SelectedItem = "dbexpose_work"
                    Assert.DoesNotContain("Orders", ItemTexts(oMain.lvwTables))
-                   oMain.lvwTables.FindItemWithText("work_tasks").Selected = True
+                   oMain.lvwTables.FindItemWithText("work tasks").Selected = True
                    Assert.Equal({"task_id", "Due Date"}, ItemTexts(oMain.lvwColumns))
 
                    AppINIValues.RememberMySQLPassword = CheckState.Checked
@@ -95,7 +95,7 @@ Public Class MySqlTests
 
         Dim sModule As String = File.ReadAllText(Path.Combine(sFolder, "Names.vb"))
         Assert.StartsWith("Module M_Work", sModule)
-        Assert.Contains("    Public Const TBL_WORK_TASKS As String = ""work_tasks""", sModule)
+        Assert.Contains("    Public Const TBL_WORK_TASKS As String = ""work tasks""", sModule)
         Assert.Contains("    Public Const FLD_WORK_TASKS_DUE_DATE As String = ""Due Date""", sModule)
         Dim sVBClass As String = File.ReadAllText(Path.Combine(sFolder, "Classes.vb"))
         Assert.Contains("Public Class clswork_tasks", sVBClass)
@@ -124,7 +124,7 @@ Public Class MySqlTests
         Assert.Equal({"c", "d"}, oDB.FilledDataTable.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("name"))))
         Assert.Equal("Orders", oDB.FilledDataTable.TableName)
         Assert.Contains("customers", oDB.TableNames)
-        Assert.DoesNotContain("work_tasks", oDB.TableNames)
+        Assert.DoesNotContain("work tasks", oDB.TableNames)
     End Sub
 
     <Fact>
