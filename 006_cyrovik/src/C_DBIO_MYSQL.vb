@@ -30,10 +30,10 @@ Public Class C_DBIO_MYSQL
     Private Const mtCOMMA As String = ","
     Private Const mtCOMMA_AND_SPACE As String = ", "
     Private Const mtEQUAL_SIGN As String = " = "
-    Private Const mtLEFT_BRACKET As String = "["
+    Private Const mtLEFT_BRACKET As String = "`"
     Private Const mtLEFT_PAREN As String = " ("
     Private Const mtPOUND_SIGN As String = "#"
-    Private Const mtRIGHT_BRACKET As String = "]"
+    Private Const mtRIGHT_BRACKET As String = "`"
     Private Const mtRIGHT_PAREN As String = ")"
     Private Const mtSEMI_COLON As String = ";"
     Private Const mtSINGLE_QUOTE As String = "'"
@@ -938,10 +938,10 @@ Public Class C_DBIO_MYSQL
     Friend Function SQL_AllTableSelect() As String
 
         ' Returns the query that selects the names of all base tables
-        ' visible through the current connection.
+        ' in the current connection's database.
 
         Return _
-        "SELECT TABLE_NAME FROM   INFORMATION_SCHEMA.Tables WHERE  TABLE_TYPE = 'BASE TABLE'"
+        "SELECT TABLE_NAME FROM   INFORMATION_SCHEMA.Tables WHERE  TABLE_TYPE = 'BASE TABLE' AND TABLE_SCHEMA = DATABASE()"
 
     End Function
 
