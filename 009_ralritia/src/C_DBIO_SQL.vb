@@ -698,6 +698,7 @@ Public Class C_DBIO_SQL
 
             Catch ex As Exception
                 'Return the blank table name array.
+                _errorMsg = ex.Message
                 Return mTableNames
 
             End Try
