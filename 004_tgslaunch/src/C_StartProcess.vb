@@ -9,11 +9,17 @@ Public Class C_StartProcess
                                  Optional ByVal ProcessState As ProcessWindowStyle = ProcessWindowStyle.Normal, _
                                  Optional ByVal ShowMsg As Boolean = True) As Boolean
         Dim p As New Process()
+        Dim oUri As Uri = Nothing
 
         Try
             With p
                 .StartInfo.FileName = ProcessPath             ' The file to start running
                 .StartInfo.WindowStyle = ProcessState         ' Specify the way the window should look at startup
+                ' Mono 6.8 finds xdg-open for an address but never runs it, so an address goes to it here.
+                If Environment.OSVersion.Platform = PlatformID.Unix AndAlso Uri.TryCreate(ProcessPath, UriKind.Absolute, oUri) AndAlso Not oUri.IsFile Then
+                    .StartInfo.FileName = "xdg-open"
+                    .StartInfo.Arguments = Chr(34) & ProcessPath & Chr(34)
+                End If
                 .Start()
             End With
             ' The result stays at the Boolean default False unless Start returns without throwing.
@@ -45,6 +51,8 @@ Public Class C_StartProcess
             ' Any exception here counts as no response, including an HTTP error status, which
             ' GetResponse raises as a WebException.
             Dim response As Net.WebResponse = wr.GetResponse()
+            ' An open response holds one of the two connections a host gets, so the third check hangs.
+            response.Close()
             WebSiteIsAvailable = True
         Catch ex As Exception
             WebSiteIsAvailable = False

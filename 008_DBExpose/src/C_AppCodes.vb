@@ -13,11 +13,11 @@ Public Class C_AppCodes
     Private mtHelpFileName As String = "DBExpose"
 
     ''' <summary>
-    ''' Codes use only this set. strExtraChar adds comma and at-sign for e-mails, passwords and
+    ''' Codes use only this set. strExtraChar adds comma, at-sign and period for e-mails, passwords and
     ''' tags, and CharactersOK detects the wider set by its greater length.
     ''' </summary>
-    Private Const strBaseChar As String = "0123456789abcdefghijklmnopqrstuvwzyzABCDEFGHIJKLMNOPQRSTUVWXYZ-"
-    Private Const strExtraChar As String = "," + "@"
+    Private Const strBaseChar As String = "0123456789abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ-"
+    Private Const strExtraChar As String = "," + "@" + "."
     Private Const mtEmailError As String = "The email address is not formatted correctly"
 
     Public Sub New()
@@ -161,7 +161,7 @@ Public Class C_AppCodes
 
     Public Function EmailOK(ByVal TestEmail As String, ByRef ErrorMsg As String, Optional ByVal EmailRequired As Boolean = False) As Boolean
         If EmailRequired AndAlso TestEmail.Length <= 0 Then
-            ErrorMsg = "An email address is requied"
+            ErrorMsg = "An email address is required"
         ElseIf TestEmail.Length > mhMaxEmailLength Then
             ErrorMsg = "The email address cannot exceed " + mhMaxEmailLength.ToString + " characters"
         ElseIf CharactersOK(TestEmail, "email address", strBaseChar + strExtraChar, ErrorMsg) Then
@@ -288,7 +288,7 @@ Public Class C_AppCodes
                     If CharString.Length > strBaseChar.Length Then
                         .Append(",")
                         .Append(vbCrLf)
-                        .Append("comma (,) and at-sign (@)")
+                        .Append("comma (,), at-sign (@) and period (.)")
                     End If
                 End With
                 ErrorMsg = sbDisplay.ToString

@@ -48,7 +48,7 @@ Public Class F_About
         End With
         ' The shell passes the mailto: URI to the default mail client, with product and version as
         ' the subject.
-        Process.Start(sProcessStart)
+        Call New tgs_launch.C_StartProcess().StartProcess(sProcessStart)
     End Sub
     Private Sub lnkWebSite_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkWebSite.LinkClicked
         ' The page address is built from the label text, so that text must stay a bare host with
