@@ -77,9 +77,10 @@ Public Class Print_Window
     'when this windows becomes active
     '-------------------------------
     Private Sub Print_Window_Activated(ByVal sender As Object, _
-                                            ByVal e As System.EventArgs) Handles MyBase.Activated
-        ' Activated fires every time the window regains focus. The flag limits setup to the first
-        ' activation, so a second Go on the same instance shows the text loaded the first time.
+                                            ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
+        ' Activated fires every time the window regains focus; Shown once, also where no window
+        ' manager activates windows (Mono under Xvfb). The flag limits setup to the first of them,
+        ' so a second Go on the same instance shows the text loaded the first time.
         If _loadingForm Then
             ' Paints the window, with the please-wait label still showing, before the possibly
             ' slow population starts.
@@ -160,12 +161,16 @@ Public Class Print_Window
         ' The document name is assigned to the print document only here. A print started before
         ' any preview uses whatever name the document already had.
         _printDocument.DocumentName = _documentName
+        ' Mono's preview leaves its own print controller on the document; putting the old one back
+        ' keeps a later Print going to the printer.
+        Dim oController As PrintController = _printDocument.PrintController
         With _printPreviewDialog
             'set up our page
             .WindowState = System.Windows.Forms.FormWindowState.Maximized
             ' Showing the preview runs BeginPrint and the PrintPage handler to render every page.
             .ShowDialog()
         End With
+        _printDocument.PrintController = oController
         rtbText.Focus()
     End Sub
 

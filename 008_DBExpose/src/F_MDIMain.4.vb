@@ -330,7 +330,7 @@ Partial Public Class F_MDIMain
 
 		AppINIValues.VBCFilename = txtVBCFilename.Text
 		AppINIValues.VBCFolder = txtVBCFolder.Text
-		AppINIValues.VBCColumnPrefix = txtVBCClassesPrefix.Text
+		AppINIValues.VBCClassPrefix = txtVBCClassesPrefix.Text
 		AppINIValues.VBCTablePrefix = txtVBCTablePrefix.Text
 		AppINIValues.VBCColumnPrefix = txtVBCColumnPrefix.Text
 		AppINIValues.VBCRegionStatements = chkVBCRegionStatements.CheckState

@@ -14,6 +14,10 @@ Friend Module UI
     ''' <summary>The answers given to the next dialogs, in order; then OK.</summary>
     Friend ReadOnly Answers As New Queue(Of DialogResult)
 
+    ''' <summary>Called with each modal dialog before it is answered, to read, fill in or click it; the
+    ''' dialogs it opens so are answered as well.</summary>
+    Friend OnDialog As Action(Of Form)
+
     ''' <summary>Runs Work on an STA thread with a modal-dialog watcher; rethrows its failure.</summary>
     Friend Sub Run(ByVal Work As Action)
         Dim oFailure As Exception = Nothing
@@ -38,6 +42,7 @@ Friend Module UI
         oThread.Start()
         oThread.Join()
         Answers.Clear()
+        OnDialog = Nothing
         If oFailure IsNot Nothing Then Throw New Exception(oFailure.Message, oFailure)
     End Sub
 
@@ -55,10 +60,23 @@ Friend Module UI
         Return Dialogs(Dialogs.Count - 1)
     End Function
 
+    ''' <summary>The dialogs OnDialog is busy with, left to it.</summary>
+    Private ReadOnly Busy As New List(Of Form)
+
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList
-            If oForm.Modal AndAlso oForm.Visible Then
+            If oForm.Modal AndAlso oForm.Visible AndAlso Not Busy.Contains(oForm) Then
                 Dialogs.Add(oForm.Text & ": " & DialogText(oForm))
+                If OnDialog IsNot Nothing Then
+                    ' A timer's ticks do not nest, so a timer of its own answers the dialogs OnDialog opens.
+                    Busy.Add(oForm)
+                    Using oTimer As New System.Windows.Forms.Timer With {.Interval = 100}
+                        AddHandler oTimer.Tick, AddressOf AnswerDialogs
+                        oTimer.Start()
+                        OnDialog(oForm)
+                    End Using
+                    Busy.Remove(oForm)
+                End If
                 oForm.DialogResult = If(Answers.Count > 0, Answers.Dequeue, DialogResult.OK)
             End If
         Next
