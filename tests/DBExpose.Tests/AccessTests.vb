@@ -7,11 +7,9 @@ Public Class AccessTests
 
     <Fact>
     Public Sub ConnectChecksThePathFirstAndBrowseCancelKeepsIt()
-        File.WriteAllLines(Out.SETTINGS_FILE, {"LastDBTabIndex=0", "AccessDatabasePath=/tmp/shop.mdb"})
+        File.WriteAllLines(UI.SETTINGS_FILE, {"LastDBTabIndex=0", "AccessDatabasePath=/tmp/shop.mdb"})
         UI.Run(Sub()
-                   Dim oMain As New F_MDIMain
-                   oMain.Show()
-                   UI.Pump()
+                   Dim oMain As F_MDIMain = UI.ShowMain()
                    Dim Connect = Function(sPath As String) As String
                                      oMain.txtAccess_DatabasePath.Text = sPath
                                      oMain.btnAccess_Connect.PerformClick()

@@ -25,12 +25,12 @@ Public Class DBaseTests
                    Assert.Equal(sTables, oMain.txtdBase_DatabaseFolder.Text)
                    oMain.btndBase_Connect.PerformClick()
                    UI.Pump()
-                   Assert.Equal({"customer.dbf", "ORDERS.DBF"}, Texts(oMain.lvwTables))
+                   Assert.Equal({"customer.dbf", "ORDERS.DBF"}, UI.Texts(oMain.lvwTables))
                    Assert.True(oMain.lvwTables.Items.Cast(Of ListViewItem).All(Function(i) i.Checked))
-                   Assert.Equal({"CUST_ID", "NAME", "ACTIVE"}, Texts(oMain.lvwColumns))
+                   Assert.Equal({"CUST_ID", "NAME", "ACTIVE"}, UI.Texts(oMain.lvwColumns))
                    oMain.lvwTables.Items(1).Selected = True
                    UI.Pump()
-                   Assert.Equal({"ORDER_NO", "SHIPPED"}, Texts(oMain.lvwColumns))
+                   Assert.Equal({"ORDER_NO", "SHIPPED"}, UI.Texts(oMain.lvwColumns))
                    Assert.Equal(2, UI.Dialogs.Count)   ' the splash screen and the folder browser only
 
                    oMain.txtdBase_DatabaseFolder.Text = sTables & "-gone"
@@ -146,16 +146,10 @@ Public Class DBaseTests
 
     ''' <summary>Opens the main window on the dBase tab with the given folder typed in.</summary>
     Private Function ShowDBaseTab(ByVal DBaseFolder As String) As F_MDIMain
-        Dim oMain As New F_MDIMain
-        oMain.Show()
-        UI.Pump()
+        Dim oMain As F_MDIMain = UI.ShowMain()
         oMain.tabDB.SelectedTab = oMain.tpgdBase
         oMain.txtdBase_DatabaseFolder.Text = DBaseFolder
         Return oMain
-    End Function
-
-    Private Shared Function Texts(ByVal oList As ListView) As String()
-        Return oList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
     End Function
 
     Private Shared Function NewFolder(ByVal Name As String) As String

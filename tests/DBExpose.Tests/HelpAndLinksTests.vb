@@ -32,7 +32,7 @@ Public Class HelpAndLinksTests
     <Fact>
     Public Sub HelpPageShowsTheHelpFileOrSaysItIsMissingAndEscapeOrTheClosePictureClosesIt()
         UI.Run(Sub()
-                   Dim oMain As F_MDIMain = OpenMain()
+                   Dim oMain As F_MDIMain = UI.ShowMain()
                    oMain.mnuHelp_Page.PerformClick()
                    Dim oHelp As F_Help = Application.OpenForms.OfType(Of F_Help).Single
                    Assert.StartsWith("DBExpose Help", oHelp.rtbText.Text)
@@ -54,7 +54,7 @@ Public Class HelpAndLinksTests
     Public Sub CheckForUpdateStartsTheUpdaterBesideTheProgramWithCheckNowOrSaysItIsMissing()
         ' The menu looks beside the running program, here the test runner, where there is none.
         UI.Run(Sub()
-                   Dim oMain As F_MDIMain = OpenMain()
+                   Dim oMain As F_MDIMain = UI.ShowMain()
                    oMain.mnuHelp_CheckForUpdate.PerformClick()
                    Assert.Equal("Error: Update application not found" & vbCrLf & vbCrLf & "To fix, try reinstalling DBExpose", UI.LastDialog)
                    oMain.Close()
@@ -78,7 +78,7 @@ Public Class HelpAndLinksTests
     <Fact>
     Public Sub OnlineAndTheLogoWarnWithoutTheSiteAndContactUsHandsTheMailtoToTheDesktop()
         UI.Run(Sub()
-                   Dim oMain As F_MDIMain = OpenMain()
+                   Dim oMain As F_MDIMain = UI.ShowMain()
                    oMain.mnuHelp_DBExposeOnline.PerformClick()
                    Assert.Equal(NO_RESPONSE & "http://www.welsatia.example/dbexpose.htm" & vbCrLf & vbCrLf & "(Are you connected to the Internet?!?)", UI.LastDialog)
                    Raise(oMain.picLogo, "OnClick", EventArgs.Empty)
@@ -94,7 +94,7 @@ Public Class HelpAndLinksTests
         Dim oSite As TcpListener = StartSite()
         Dim sSite As String = CType(oSite.LocalEndpoint, IPEndPoint).ToString
         UI.Run(Sub()
-                   Dim oMain As F_MDIMain = OpenMain()
+                   Dim oMain As F_MDIMain = UI.ShowMain()
                    oMain.mnuHelp_About.PerformClick()
                    Assert.Contains(moInfo.Title & " (" & moInfo.Version.ToString & ")", UI.LastDialog)
                    Assert.Contains(moInfo.Copyright & " All rights reserved.", UI.LastDialog)
@@ -146,13 +146,6 @@ Public Class HelpAndLinksTests
                End Sub)
         oSite.Stop()
     End Sub
-
-    Private Function OpenMain() As F_MDIMain
-        Dim oMain As New F_MDIMain
-        oMain.Show()
-        UI.Pump()
-        Return oMain
-    End Function
 
     ''' <summary>Calls a control's protected On... method, as a click, key or link click would.</summary>
     Private Sub Raise(ByVal oControl As Control, ByVal sMethod As String, ByVal oArgs As EventArgs)

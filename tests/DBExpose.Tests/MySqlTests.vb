@@ -7,8 +7,6 @@ Imports MySql.Data.MySqlClient
 ''' </summary>
 Public Class MySqlTests
 
-    Private Const SETTINGS_FILE As String = "/usr/share/DBExpose/DBExpose.txt"
-
     Public Sub New()
         Exec("dbexpose_shop", "DROP TABLE IF EXISTS Orders, customers, Bills",
              "CREATE TABLE Orders (order_id INT PRIMARY KEY, name VARCHAR(40), price INT)",
@@ -27,18 +25,18 @@ Public Class MySqlTests
                    Connect(oMain, "dbexpose")
                    Assert.Equal({"dbexpose_shop", "dbexpose_work", "information_schema"}, oMain.cmbMySQL_Databases.Items.Cast(Of String))
                    Assert.Equal("dbexpose_shop", oMain.cmbMySQL_Databases.SelectedItem)
-                   Dim sTables = ItemTexts(oMain.lvwTables)
+                   Dim sTables = UI.Texts(oMain.lvwTables)
                    Assert.Equal({"Bills", "customers", "Orders"}, sTables.Where(Function(s) {"Bills", "customers", "Orders"}.Contains(s)))
                    Assert.True(oMain.lvwTables.Items.Cast(Of ListViewItem).All(Function(i) i.Checked))
                    Assert.Empty(UI.Dialogs.Skip(1))
                    Assert.Contains("MySQLPassword=", File.ReadAllLines(SETTINGS_FILE))
                    oMain.lvwTables.FindItemWithText("customers").Selected = True
-                   Assert.Equal({"customer_id"}, ItemTexts(oMain.lvwColumns))
+                   Assert.Equal({"customer_id"}, UI.Texts(oMain.lvwColumns))
 
                    oMain.cmbMySQL_Databases.SelectedItem = "dbexpose_work"
-                   Assert.DoesNotContain("Orders", ItemTexts(oMain.lvwTables))
+                   Assert.DoesNotContain("Orders", UI.Texts(oMain.lvwTables))
                    oMain.lvwTables.FindItemWithText("work tasks").Selected = True
-                   Assert.Equal({"task_id", "Due Date"}, ItemTexts(oMain.lvwColumns))
+                   Assert.Equal({"task_id", "Due Date"}, UI.Texts(oMain.lvwColumns))
 
                    AppINIValues.RememberMySQLPassword = CheckState.Checked
                    Connect(oMain, "dbexpose")
@@ -153,9 +151,7 @@ Public Class MySqlTests
     End Sub
 
     Private Shared Function ShowMain() As F_MDIMain
-        Dim oMain As New F_MDIMain
-        oMain.Show()
-        UI.Pump()
+        Dim oMain As F_MDIMain = UI.ShowMain()
         Assert.Equal("  MySQL  ", oMain.tabDB.SelectedTab.Text)
         Return oMain
     End Function
@@ -173,10 +169,6 @@ Public Class MySqlTests
             CType(Pairs(i), TextBox).Text = CStr(Pairs(i + 1))
         Next
     End Sub
-
-    Private Shared Function ItemTexts(ByVal oList As ListView) As String()
-        Return oList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
-    End Function
 
     Private Shared Sub Exec(ByVal Database As String, ParamArray Sql() As String)
         Using oConn As New MySqlConnection("Server=127.0.0.1;Database=" & Database & ";User ID=dbexpose;Password=dbexpose")

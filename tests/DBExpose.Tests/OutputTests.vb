@@ -168,8 +168,6 @@ End Class
 ''' </summary>
 Friend Module Out
 
-    Friend Const SETTINGS_FILE As String = "/usr/share/DBExpose/DBExpose.txt"
-
     ''' <summary>A folder of its own under the temp folder, not yet there.</summary>
     Friend Function NewFolder(ByVal Name As String) As String
         Dim sFolder As String = Path.Combine(Path.GetTempPath, "dbexpose-out", Name)
@@ -197,15 +195,13 @@ Friend Module Out
         File.WriteAllLines(SETTINGS_FILE, {"LastDBTabIndex=3", "MySQLServer=127.0.0.1", "MySQLUserID=dbexpose",
                                            "MySQLPassword=dbexpose", "RememberMySQLPassword=1"}.Concat(SettingLines))
         UI.Run(Sub()
-                   Dim oMain As New F_MDIMain
-                   oMain.Show()
-                   UI.Pump()
+                   Dim oMain As F_MDIMain = UI.ShowMain()
                    oMain.btnMySQL_Connect.PerformClick()
                    oMain.cmbMySQL_Databases.SelectedItem = "dbexpose_work"
                    For Each oItem As ListViewItem In oMain.lvwTables.Items.Cast(Of ListViewItem).Where(Function(i) Not i.Text.StartsWith("out_")).ToList
                        oMain.lvwTables.Items.Remove(oItem)
                    Next
-                   Assert.Equal({"out_items", "out_lines", "out_orders"}, oMain.lvwTables.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                   Assert.Equal({"out_items", "out_lines", "out_orders"}, UI.Texts(oMain.lvwTables))
                    Work(oMain)
                    oMain.Close()
                End Sub)

@@ -20,14 +20,14 @@ Public Class SqlServerTests
                    Dim oMain As F_MDIMain = SqlTab(Path.Combine(DataFolder, "SqlTab.mdf"), User, Password)
                    oMain.btnSQL_Connect.PerformClick()
                    UI.Pump()
-                   Assert.Equal({"customers", "Items", "orders"}, Texts(oMain.lvwTables))
+                   Assert.Equal({"customers", "Items", "orders"}, UI.Texts(oMain.lvwTables))
                    Assert.True(oMain.lvwTables.Items.Cast(Of ListViewItem).All(Function(i) i.Checked))
                    oMain.lvwTables.Items(2).Selected = True
                    UI.Pump()
-                   Assert.Equal({"Id"}, Texts(oMain.lvwColumns))
+                   Assert.Equal({"Id"}, UI.Texts(oMain.lvwColumns))
                    oMain.lvwTables.Items(0).Selected = True
                    UI.Pump()
-                   Assert.Equal({"Id", "First Name"}, Texts(oMain.lvwColumns))
+                   Assert.Equal({"Id", "First Name"}, UI.Texts(oMain.lvwColumns))
                    Assert.Equal(1, UI.Dialogs.Count)   ' the splash screen
                End Sub)
     End Sub
@@ -41,8 +41,8 @@ Public Class SqlServerTests
                    Dim oMain As F_MDIMain = ConnStrTab(sConnStr)
                    oMain.btnSQLConnStr_Connect.PerformClick()
                    UI.Pump()
-                   Assert.Equal({"Parts"}, Texts(oMain.lvwTables))
-                   Assert.Equal({"Sku", "Qty"}, Texts(oMain.lvwColumns))
+                   Assert.Equal({"Parts"}, UI.Texts(oMain.lvwTables))
+                   Assert.Equal({"Sku", "Qty"}, UI.Texts(oMain.lvwColumns))
                End Sub)
         Assert.Contains("SQLCS_ConnectionString=" & sConnStr, File.ReadAllLines(gtApp_INI_Path))
     End Sub
@@ -152,9 +152,7 @@ Public Class SqlServerTests
 
     ''' <summary>Opens the main window on the SQL tab with the stand-in's server and the given fields.</summary>
     Private Shared Function SqlTab(ByVal Database As String, ByVal UserID As String, ByVal Pwd As String) As F_MDIMain
-        Dim oMain As New F_MDIMain
-        oMain.Show()
-        UI.Pump()
+        Dim oMain As F_MDIMain = UI.ShowMain()
         oMain.tabDB.SelectedIndex = 1
         oMain.txtSQL_Server.Text = Server
         oMain.txtSQL_Database.Text = Database
@@ -164,9 +162,7 @@ Public Class SqlServerTests
     End Function
 
     Private Shared Function ConnStrTab(ByVal ConnectionString As String) As F_MDIMain
-        Dim oMain As New F_MDIMain
-        oMain.Show()
-        UI.Pump()
+        Dim oMain As F_MDIMain = UI.ShowMain()
         oMain.tabDB.SelectedIndex = 2
         oMain.txtSQLConnStr_ConnectionString.Text = ConnectionString
         Return oMain
@@ -185,10 +181,6 @@ Public Class SqlServerTests
 
     Private Shared Function ConnStr(ByVal Database As String) As String
         Return "Data Source=" & Server & ";Initial Catalog=" & Database & ";User ID=" & User & ";Password=" & Password
-    End Function
-
-    Private Shared Function Texts(ByVal List As ListView) As String()
-        Return List.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
     End Function
 
     Private Shared Function Rows(ByVal Table As DataTable) As String()

@@ -3,8 +3,6 @@
 ''' </summary>
 Public Class StartAndOptionsTests
 
-    Private Const SETTINGS_FILE As String = "/usr/share/DBExpose/DBExpose.txt"
-
     <Fact>
     Public Sub MainWindowOpensWithTheSettingsFileAndWritesChangesWhenItCloses()
         Directory.CreateDirectory(Path.GetDirectoryName(SETTINGS_FILE))
@@ -13,9 +11,7 @@ Public Class StartAndOptionsTests
                                            "CSCClassPrefix=cls", "CSCNamespace=Shop", "CSCColumnPrefix=COL_"})
 
         UI.Run(Sub()
-                   Dim oMain As New F_MDIMain
-                   oMain.Show()
-                   UI.Pump()
+                   Dim oMain As F_MDIMain = UI.ShowMain()
                    Assert.Equal(1, UI.Dialogs.Count)   ' the splash screen
                    Assert.Equal(800, oMain.Width)
                    Assert.Equal(520, oMain.Height)

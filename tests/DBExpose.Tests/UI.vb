@@ -46,6 +46,22 @@ Friend Module UI
         If oFailure IsNot Nothing Then Throw New Exception(oFailure.Message, oFailure)
     End Sub
 
+    ''' <summary>The program's settings file under Mono (CommonApplicationData is /usr/share).</summary>
+    Friend Const SETTINGS_FILE As String = "/usr/share/DBExpose/DBExpose.txt"
+
+    ''' <summary>Opens the main window as the program does (splash answered) and lets it settle.</summary>
+    Friend Function ShowMain() As F_MDIMain
+        Dim oMain As New F_MDIMain
+        oMain.Show()
+        Pump()
+        Return oMain
+    End Function
+
+    ''' <summary>The texts of a list view's items, in order.</summary>
+    Friend Function Texts(ByVal oList As ListView) As String()
+        Return oList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
+    End Function
+
     ''' <summary>Lets the form's queued messages run.</summary>
     Friend Sub Pump()
         For i As Integer = 1 To 20
