@@ -18,7 +18,7 @@ Public Class C_FolderExists
 
     Public ReadOnly Property FolderExists() As Boolean
         Get
-            Return msFolder.Length > 0 AndAlso Directory.Exists(msFolder)
+            Return Directory.Exists(msFolder)
         End Get
     End Property
 
