@@ -783,8 +783,8 @@ Partial Public Class F_MDIMain
 		Initialize_CS_Class()
 
 		Dim TableName As String = ""
-		' Every item in lvwTables is written, checked or not.
-		For Each LVI As ListViewItem In lvwTables.Items
+		' Only the checked items in lvwTables are written.
+		For Each LVI As ListViewItem In lvwTables.CheckedItems
 			TableName = LVI.SubItems(0).Text
 			Dim AccessBase As New C_DBIO_Access(txtAccess_DatabasePath.Text, txtAccess_Password.Text)
 			AccessBase.SQLTop = 1

@@ -44,7 +44,7 @@ Partial Public Class F_MDIMain
 		Dim strTableName As String = ""
 		' The table name is the first column of the list view; every listed item is exported, not
 		' only selected ones.
-		For Each lvi As ListViewItem In Me.lvwTables.Items	'---For each table in the table list view
+		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 
 			oDB = New oMyDBAccess(Me.txtAccess_DatabasePath.Text, Me.txtAccess_Password.Text)
@@ -121,7 +121,7 @@ Partial Public Class F_MDIMain
 		If Not RegionStmts Then sw.WriteLine()
 
 		Dim strTableName As String = ""
-		For Each lvi As ListViewItem In Me.lvwTables.Items	'---For each table in the table list view
+		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text				'---Retrieve just the table name
 
 			oDB = New oMyDBAccess(Me.txtAccess_DatabasePath.Text, Me.txtAccess_Password.Text)
@@ -162,7 +162,7 @@ Partial Public Class F_MDIMain
 		Me.Initialize_CS_Class()
 
 		Dim strTableName As String = ""
-		For Each lvi As ListViewItem In Me.lvwTables.Items	'---For each table in the table list view
+		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 
 			Dim oDB As oMyMSSQL = New oMyMSSQL(ConnectionString)
@@ -223,7 +223,7 @@ Partial Public Class F_MDIMain
 		Me.Initialize_VB_Class()
 
 		Dim strTableName As String = ""
-		For Each lvi As ListViewItem In Me.lvwTables.Items	'---For each table in the table list view
+		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 
 			Dim oDB As oMyMSSQL = New oMyMSSQL(ConnectionString)
@@ -287,7 +287,7 @@ Partial Public Class F_MDIMain
 		If Not RegionStmts Then sw.WriteLine()
 
 		Dim strTableName As String = ""
-		For Each lvi As ListViewItem In Me.lvwTables.Items	'---For each table in the table list view
+		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text				'---Retrieve just the table name
 
 			Dim oDB As oMyMSSQL = New oMyMSSQL(ConnectionString)
@@ -321,7 +321,7 @@ Partial Public Class F_MDIMain
 		Me.Initialize_CS_Class()
 
 		Dim strTableName As String = ""
-		For Each lvi As ListViewItem In Me.lvwTables.Items	'---For each table in the table list view
+		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 
 			' SelectedItem must be set; with no database chosen, ToString on Nothing throws a
@@ -382,7 +382,7 @@ Partial Public Class F_MDIMain
 		Me.Initialize_VB_Class()
 
 		Dim strTableName As String = ""
-		For Each lvi As ListViewItem In Me.lvwTables.Items	'---For each table in the table list view
+		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 
 			Dim oDB As oMySQL = New oMySQL(Me.txtMySQL_Server.Text, Me.cmbMySQL_Databases.SelectedItem.ToString, Me.txtMySQL_UserID.Text, Me.txtMySQL_Password.Text)
@@ -445,7 +445,7 @@ Partial Public Class F_MDIMain
 		If Not RegionStmts Then sw.WriteLine()
 
 		Dim strTableName As String = ""
-		For Each lvi As ListViewItem In Me.lvwTables.Items	'---For each table in the table list view
+		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text				'---Retrieve just the table name
 
 			Dim oDB As oMySQL = New oMySQL(Me.txtMySQL_Server.Text, Me.cmbMySQL_Databases.SelectedItem.ToString, Me.txtMySQL_UserID.Text, Me.txtMySQL_Password.Text)
@@ -484,7 +484,7 @@ Partial Public Class F_MDIMain
 
 		Dim strTableName As String = ""
 		Dim strClassName As String = ""
-		For Each lvi As ListViewItem In Me.lvwTables.Items	'---For each table in the table list view
+		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 			Dim sCols As String() = dBaseGetColumns(strTableName)
 			' An empty column array has an upper bound of -1, so a file with no columns gets no
@@ -547,7 +547,7 @@ Partial Public Class F_MDIMain
 
 		Dim strTableName As String = ""
 		Dim strClassName As String = ""
-		For Each lvi As ListViewItem In Me.lvwTables.Items	'---For each table in the table list view
+		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 			Dim sCols As String() = dBaseGetColumns(strTableName)
 			If sCols.GetUpperBound(0) >= 0 Then
@@ -619,7 +619,7 @@ Partial Public Class F_MDIMain
 
 		Dim strTableName As String = ""
 		Dim strClassName As String = ""
-		For Each lvi As ListViewItem In Me.lvwTables.Items	'---For each table in the table list view
+		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 			Dim sCols As String() = dBaseGetColumns(strTableName)
 			If sCols.GetUpperBound(0) >= 0 Then

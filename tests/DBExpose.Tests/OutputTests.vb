@@ -70,6 +70,26 @@ Public Class OutputTests
     End Sub
 
     <Fact>
+    Public Sub AnUntickedTableIsLeftOutOfEveryBuild()
+        Dim sFolder As String = Out.NewFolder("ticked")
+        Directory.CreateDirectory(sFolder)
+        Out.Start({"LastOutputTabIndex=0", "VBMFilename=Names", "VBMModuleName=Names", "VBMFolder=" & sFolder, "VBCFilename=Classes",
+                   "VBCFolder=" & sFolder, "CSCFilename=Classes", "CSCFolder=" & sFolder, "CSCNamespace=Shop"},
+                  Sub(oMain)
+                      oMain.lvwTables.FindItemWithText("out_lines").Checked = False
+                      For iTab As Integer = 0 To 2
+                          oMain.tabOutput.SelectedIndex = iTab
+                          oMain.btnBuild.PerformClick()
+                      Next
+                  End Sub)
+        For Each sFile As String In {"Names.vb", "Classes.vb", "Classes.cs"}
+            Dim sCode As String = File.ReadAllText(Path.Combine(sFolder, sFile))
+            Assert.Contains("out_orders", sCode)
+            Assert.DoesNotContain("out_lines", sCode)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub NamesAreCheckedBeforeAnythingIsWritten()
         Dim sFolder As String = Out.NewFolder("names")
         Directory.CreateDirectory(sFolder)
