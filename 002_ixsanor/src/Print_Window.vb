@@ -596,7 +596,8 @@ Public Class Print_Window
                     ' The font is taken from the source control only for the non-rich sources.
                     ' Rich text keeps the formatting carried in its Rtf.
                     .Font = _printSource.ControlFont
-                    .Rtf = _printSource.Text.Rtf
+                    ' Plain text has no formatting to carry, and Mono's RTF drops some closing braces.
+                    .Text = _printSource.Text.Text
                 Case Else
                     .Text = ""
             End Select

@@ -40,6 +40,24 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub ACSharpClassIsShownWithEveryBrace()
+        Dim sFolder As String = Out.NewFolder("print-cs")
+        Directory.CreateDirectory(sFolder)
+        Dim sShown As String = ""
+        Out.Start({"LastOutputTabIndex=2", "Print=1", "CSCFilename=Tables", "CSCFolder=" & sFolder, "CSCNamespace=Shop"},
+                  Sub(oMain)
+                      UI.OnDialog = Sub(oDialog)
+                                        If TypeOf oDialog Is Print_Window Then sShown = oDialog.Controls.OfType(Of RichTextBoxPrintCtrl).Single.Text
+                                    End Sub
+                      UI.Answers.Enqueue(DialogResult.OK)               ' an empty header line
+                      UI.Answers.Enqueue(DialogResult.Yes)              ' go on
+                      oMain.btnBuild.PerformClick()
+                      Assert.StartsWith("Print Window: ", UI.LastDialog)
+                  End Sub)
+        Assert.EndsWith(File.ReadAllText(Path.Combine(sFolder, "Tables.cs")).TrimEnd, sShown.Replace(vbCr, "").TrimEnd)
+    End Sub
+
+    <Fact>
     Public Sub ACancelledOrEmptyHeaderLineAsksWhetherToGoOn()
         Dim sFolder As String = Out.NewFolder("print-header")
         Out.Start({"LastOutputTabIndex=0", "Print=1", "VBMFilename=Names", "VBMModuleName=Names", "VBMFolder=" & sFolder},
