@@ -263,7 +263,7 @@ Public Class C_DBIO_dBase
             '--Retrieve the records into the local dataset object using the SQL query
             objDataAdapter = New OleDbDataAdapter(_sqlString, objConnection)
 
-            _dataTable.Clear()
+            _dataTable.Reset()
 
             With objDataAdapter
                 '--Query DB and place data into local dataset object

@@ -242,7 +242,7 @@ Public Class C_DBIO_Access
         Try
             db_connection = New OleDbConnection(dbConnectionString)
             data_adaptor = New OleDbDataAdapter(_sqlString, db_connection)
-            _dataTable.Clear()
+            _dataTable.Reset()
 
             With data_adaptor
                 .Fill(_dataTable)
@@ -738,6 +738,7 @@ Public Class C_DBIO_Access
 
     Private Function DatabasePathOK(ByVal DatabasePath As String) As Boolean
         ' return true if the format of the database path appears to be appropriate/present
+        dbACCDB = False
 
         If DatabasePath.ToUpper.EndsWith(".MDB") Then
             If DatabasePath.Length <= 4 Then

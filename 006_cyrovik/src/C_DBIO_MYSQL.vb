@@ -284,7 +284,7 @@ Public Class C_DBIO_MYSQL
         Dim connectionP As New MySqlConnection()
 
         Try
-            _dataTable.Clear()
+            _dataTable.Reset()
 
             connectionP = New MySqlConnection(_ConnectionString)
 

@@ -139,9 +139,9 @@ Public Class C_Strings
         If ReplaceTargetLength = 1 Then
             Words = InString.Split(ReplaceTarget)
         Else
-            ' With TrimEnds True the empty words at either end are left out, so the StartsWith and
-            ' EndsWith checks below put the replacement back there.
-            Words = SplitMultiple(InString, ReplaceTarget, True)
+            ' With TrimEnds False the empty words at either end stay, as String.Split keeps them, so
+            ' the join below puts the replacement there once.
+            Words = SplitMultiple(InString, ReplaceTarget, False)
         End If
 
         Dim ReturnValue$
@@ -161,8 +161,6 @@ Public Class C_Strings
         ReturnValue = ""
         SB = New C_StringBuilder
         With SB
-            If InString.StartsWith(ReplaceTarget) Then ReturnValue = ReplacementValue
-
             ' For example "a--b" with "--" and "+" gives words "a" and "b" and the result "a+b".
             For I = 0 To Words.GetUpperBound(0)
                 .Clear()
@@ -171,13 +169,6 @@ Public Class C_Strings
                 If I < Words.GetUpperBound(0) Then .AppendString(ReplacementValue)
                 ReturnValue = .FullText
             Next
-
-            If InString.EndsWith(ReplaceTarget) Then
-                .Clear()
-                .AppendString(ReturnValue)
-                .AppendString(ReplacementValue)
-                ReturnValue = .FullText
-            End If
         End With
         SB = Nothing
 

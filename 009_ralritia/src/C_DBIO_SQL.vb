@@ -295,7 +295,7 @@ Public Class C_DBIO_SQL
             Dim selectAdaptor As New SqlDataAdapter(_sqlString, theConnection)
 
             'Make sure the datatable is empty pefore we start.
-            _dataTable.Clear()
+            _dataTable.Reset()
             With selectAdaptor
                 'Create the table.   
                 .Fill(_dataTable)

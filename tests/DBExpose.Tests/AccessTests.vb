@@ -46,6 +46,9 @@ Public Class AccessTests
                      New C_DBIO_Access(sAccdb, "").ConnectionString)
         Assert.Equal("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & sAccdb & ";Jet OLEDB:Database Password=pw;",
                      New C_DBIO_Access(sAccdb, "pw").ConnectionString)
+        Dim oBoth As New C_DBIO_Access(sAccdb, "")
+        oBoth.DatabasePath = sMdb
+        Assert.Equal("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sMdb & ";", oBoth.ConnectionString)
 
         ' Neither a missing file nor another kind of file gets a connection string.
         For Each sPath As String In {Path.Combine(sFolder, "none.mdb"), Path.Combine(sFolder, "shop.dbf")}

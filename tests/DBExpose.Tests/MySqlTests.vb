@@ -126,6 +126,16 @@ Public Class MySqlTests
     End Sub
 
     <Fact>
+    Public Sub LibraryReadsASecondTableWithOnlyItsOwnColumns()
+        Dim oDB As New C_DBIO_MYSQL("127.0.0.1", "dbexpose_shop", "dbexpose", "dbexpose")
+        oDB.DatabaseTableName(True) = "Orders"
+        Assert.True(oDB.PopulateDataTable(False), oDB.ErrorMessage)
+        oDB.DatabaseTableName(True) = "customers"
+        Assert.True(oDB.PopulateDataTable(False), oDB.ErrorMessage)
+        Assert.Equal({"customer_id"}, oDB.TableColumnNames)
+    End Sub
+
+    <Fact>
     Public Sub LibraryInsertsUpdatesDeletesAndWritesAddedRowsWithTheCommandBuilder()
         UI.Run(Sub()
                    Dim oDB As New C_DBIO_MYSQL("127.0.0.1", "dbexpose_shop", "dbexpose", "dbexpose")

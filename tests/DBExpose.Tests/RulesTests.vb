@@ -17,6 +17,17 @@ Public Class RulesTests
     End Sub
 
     <Fact>
+    Public Sub ReplaceStringReplacesEachTargetOnceAtEitherEndToo()
+        Dim oStrings As New C_Strings
+        Assert.Equal("a+b", oStrings.ReplaceString("a--b", "--", "+"))
+        Assert.Equal("+a+", oStrings.ReplaceString("--a--", "--", "+"))
+        Assert.Equal(";a;", oStrings.ReplaceString(",a,", ",", ";"))
+        Assert.Equal("a-b", oStrings.ReplaceString("a-b", "--", "+"))
+        Assert.Equal("<b>", oStrings.ConvertMarkupChar("&lt;b&gt;"))
+        Assert.Equal("<", oStrings.ConvertMarkupChar("&amp;lt;"))
+    End Sub
+
+    <Fact>
     Public Sub ListviewChecksUnchecksAndFillsTheResizedColumn()
         Dim oList As New ListView With {.CheckBoxes = True, .View = View.Details, .Width = 300}
         oList.Columns.Add("Name", 100)
