@@ -112,7 +112,7 @@ Public Class HelpAndLinksTests
                End Sub)
         oSite.Stop()
         Assert.Equal({"http://" & sSite & "/dbexpose.htm",
-                      "mailto:techsupport@vendor.example?Subject=" & moInfo.Title & " (" & moInfo.Version.ToString & ")"}, HandedToDesktop(2))
+                      "mailto:techsupport@vendor.example?Subject=" & moInfo.Title & " (" & moInfo.Version.ToString & ")"}, HandedToDesktop(2).OrderBy(Function(s) s))    ' two processes: either may write first
     End Sub
 
     <Fact>
