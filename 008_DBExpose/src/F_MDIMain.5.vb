@@ -21,7 +21,7 @@ Partial Public Class F_MDIMain
 #Region " ... MS Access "
 
 	''' <summary>
-	''' Writes one VB class per listed Access table into a single file; each class holds name
+	''' Writes one VB class per checked Access table into a single file; each class holds name
 	''' constants plus read-only TableName and column name properties.
 	''' </summary>
 	Private Sub Publish_Access_to_VB_Class( _
@@ -42,8 +42,8 @@ Partial Public Class F_MDIMain
 		Me.Initialize_VB_Class()
 
 		Dim strTableName As String = ""
-		' The table name is the first column of the list view; every listed item is exported, not
-		' only selected ones.
+		' The table name is the first column of the list view; only the checked items are exported,
+		' whether selected or not.
 		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 
@@ -99,7 +99,7 @@ Partial Public Class F_MDIMain
 	End Sub
 
 	''' <summary>
-	''' Writes one module for all listed tables holding only constants, with one region per table
+	''' Writes one module for all checked tables holding only constants, with one region per table
 	''' when regions are enabled.
 	''' </summary>
 	Private Sub Publish_Access_to_VB_Module( _
