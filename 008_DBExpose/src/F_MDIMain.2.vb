@@ -161,6 +161,7 @@ Partial Public Class F_MDIMain
         ' size, or they would be overwritten.
         pnlTables.Width = AppINIValues.TablesPanelWidth
         pnlOutput.Width = AppINIValues.OutputPanelWidth
+        miOutputPanelWidth = pnlOutput.Width
 
         chkPrint.CheckState = AppINIValues.Print
 
@@ -168,12 +169,12 @@ Partial Public Class F_MDIMain
 
 
     ''' <summary>
-    ''' Records the output panel width at the start of a drag. Maximizing or restoring raises
-    ''' SizeChanged without ResizeBegin, so the last recorded width is reused then.
+    ''' Records the output panel width at the start of a drag and when the splitter moves. Maximizing
+    ''' or restoring raises SizeChanged without ResizeBegin, so the last recorded width is reused then.
     ''' </summary>
     Private Sub F_MDIMain_ResizeBegin(sender As Object, _
                                 e As System.EventArgs) _
-                            Handles Me.ResizeBegin
+                            Handles Me.ResizeBegin, splRight.SplitterMoved
 
         'Prevent drawing issue when rows/columns listview is sizeable.
 
@@ -213,6 +214,7 @@ Partial Public Class F_MDIMain
             ConfigureDBTab()
 
         End If
+        aoOptions.Dispose()
 
     End Sub
 
@@ -293,6 +295,7 @@ Partial Public Class F_MDIMain
 
         aoAbout = New F_About
         aoAbout.ShowDialog()
+        aoAbout.Dispose()
 
     End Sub
 

@@ -501,6 +501,7 @@ Partial Public Class F_MDIMain
 
             txtSQL_Database.Focus()
 
+            SQLConn.Dispose()
             Exit Sub
 
         End Try
@@ -635,9 +636,9 @@ Partial Public Class F_MDIMain
         Else
 
             sTemp = Me.txtSQL_Database.Text.ToLower
-            ' Even a plain database name must end in .mdf. Because of the ToLower above, .MDF
-            ' passes too.
-            If (sTemp.EndsWith(".mdf") = False) Then
+            ' A full path must end in .mdf; a plain database name is sent as a catalog as it is
+            ' (see SQLConnString). Because of the ToLower above, .MDF passes too.
+            If sTemp.Contains("\") AndAlso (sTemp.EndsWith(".mdf") = False) Then
 
                 sMessage = "The Database Name or Full Path does not point to an SQL database"
                 DisplayOops(sMessage, False, "")

@@ -85,6 +85,7 @@ Partial Public Class F_MDIMain
 				dBaseGetColumns = AltColumns
 			End If
 
+			odbcConnection.Close()
 			Exit Function
 		End Try
 
@@ -93,6 +94,8 @@ Partial Public Class F_MDIMain
 		For i As Integer = 0 To odbcDataReader.FieldCount - 1
 			columnNames(i) = odbcDataReader.GetName(i)
 		Next i
+		odbcDataReader.Close()
+		odbcConnection.Close()
 
 		Return columnNames
 	End Function
@@ -115,8 +118,7 @@ Partial Public Class F_MDIMain
 	Private Function dBaseTryII(ByVal TableName As String) As String()
 
 
-		Dim fstream As FileStream
-		fstream = File.OpenRead(txtdBase_DatabaseFolder.Text & "\" & TableName)
+		Dim fstream As FileStream = Nothing
 
 		Dim aryColumnNames() As String
 		Dim blankStringArray As String() = {}
@@ -127,6 +129,7 @@ Partial Public Class F_MDIMain
 		aryColumnNames = blankStringArray
 
 		Try
+			fstream = File.OpenRead(txtdBase_DatabaseFolder.Text & "\" & TableName)
 			For row As Integer = 0 To 31
 				col = ""
 				For colx As Integer = 0 To 15
@@ -153,6 +156,8 @@ Partial Public Class F_MDIMain
 			Next
 		Catch ex As Exception
 			aryColumnNames = blankStringArray
+		Finally
+			If fstream IsNot Nothing Then fstream.Close()
 		End Try
 
 		Return aryColumnNames
@@ -806,16 +811,16 @@ Partial Public Class F_MDIMain
 					' under the same name.
 					CSColumnNameProperty(txtCSCColumnPrefix.Text, AccessBase.TableColumnNames(ColIndex).Replace(" ", "_"))
 				Next ColIndex
+				'Close class
+				Dim SB As New C_StringBuilder
+				With SB
+					.AppendString("    ")
+					.AppendString("}")
+					sw.WriteLine(.FullText)
+				End With
+				SB = Nothing
 			End If
 			AccessBase = Nothing
-			'Close class
-			Dim SB As New C_StringBuilder
-			With SB
-				.AppendString("    ")
-				.AppendString("}")
-				sw.WriteLine(.FullText)
-			End With
-			SB = Nothing
 		Next
 		' Closes the namespace brace opened by Initialize_CS_Class.
 		sw.WriteLine("}")

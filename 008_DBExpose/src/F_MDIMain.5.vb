@@ -82,15 +82,14 @@ Partial Public Class F_MDIMain
 				Next
 				If RegionStmts Then Me.AddEndRegion()
 
+				' Closes the "Properties" region that VBTableNameProperty opens and leaves open, so
+				' the Members, Properties and Column Names regions nest and all end before "End
+				' Class".
+				If RegionStmts Then Me.AddEndRegion()
+
+				sw.WriteLine("End Class")
 			End If	'---End of actually making the files
 			oDB = Nothing
-
-			' Closes the "Properties" region that VBTableNameProperty opens and leaves open, so
-			' the Members, Properties and Column Names regions nest and all end before "End
-			' Class".
-			If RegionStmts Then Me.AddEndRegion()
-
-			sw.WriteLine("End Class")
 		Next	'---Tables
 
 		sw.Close()
@@ -188,18 +187,16 @@ Partial Public Class F_MDIMain
 					Me.CSColumnNameProperty(Me.txtCSCColumnPrefix.Text, oDB.TableColumnNames(x).Replace(" ", "_"))
 				Next
 
+				' Writes the four-space-indented brace that closes this table's class.
+				Dim oMySB As New oMyStringBuilder()
+				With oMySB
+					.AppendString("    ")
+					.AppendString("}")
+					sw.WriteLine(.FullText)
+				End With
+				oMySB = Nothing
 			End If	'---End of actually making the files
 			oDB = Nothing
-
-			' Writes the four-space-indented brace that closes this table's class.
-			Dim oMySB As New oMyStringBuilder()
-			With oMySB
-				.AppendString("    ")
-				.AppendString("}")
-				sw.WriteLine(.FullText)
-			End With
-			oMySB = Nothing
-
 		Next	'---Tables
 
 		' Closes the outer block that stays open after the last class.
@@ -258,12 +255,11 @@ Partial Public Class F_MDIMain
 				Next
 				If RegionStmts Then Me.AddEndRegion()
 
+				If RegionStmts Then Me.AddEndRegion()
+
+				sw.WriteLine("End Class")
 			End If	'---End of actually making the files
 			oDB = Nothing
-
-			If RegionStmts Then Me.AddEndRegion()
-
-			sw.WriteLine("End Class")
 		Next	'---Tables
 
 		sw.Close()
@@ -350,17 +346,15 @@ Partial Public Class F_MDIMain
 					Me.CSColumnNameProperty(Me.txtCSCColumnPrefix.Text, oDB.TableColumnNames(x).Replace(" ", "_"))
 				Next
 
+				Dim oMySB As New oMyStringBuilder()
+				With oMySB
+					.AppendString("    ")
+					.AppendString("}")
+					sw.WriteLine(.FullText)
+				End With
+				oMySB = Nothing
 			End If	'---End of actually making the files
 			oDB = Nothing
-
-			Dim oMySB As New oMyStringBuilder()
-			With oMySB
-				.AppendString("    ")
-				.AppendString("}")
-				sw.WriteLine(.FullText)
-			End With
-			oMySB = Nothing
-
 		Next	'---Tables
 
 		sw.WriteLine("}")
@@ -417,12 +411,11 @@ Partial Public Class F_MDIMain
 				Next
 				If RegionStmts Then Me.AddEndRegion()
 
+				If RegionStmts Then Me.AddEndRegion()
+
+				sw.WriteLine("End Class")
 			End If	'---End of actually making the files
 			oDB = Nothing
-
-			If RegionStmts Then Me.AddEndRegion()
-
-			sw.WriteLine("End Class")
 		Next	'---Tables
 
 		sw.Close()
@@ -488,7 +481,7 @@ Partial Public Class F_MDIMain
 			strTableName = lvi.SubItems.Item(0).Text
 			Dim sCols As String() = dBaseGetColumns(strTableName)
 			' An empty column array has an upper bound of -1, so a file with no columns gets no
-			' class body.
+			' class.
 			If sCols.GetUpperBound(0) >= 0 Then
 				' Drops the last four characters, the file extension, then turns remaining spaces
 				' and dots into underscores, e.g. "Old Orders.v2.dbf" becomes "OLD_ORDERS_V2". A
@@ -515,16 +508,14 @@ Partial Public Class F_MDIMain
 				For x As Integer = 0 To sCols.GetUpperBound(0)
 					Me.CSColumnNameProperty(Me.txtCSCColumnPrefix.Text, sCols(x).Replace(" ", "_"))
 				Next
+				Dim oMySB As New oMyStringBuilder()
+				With oMySB
+					.AppendString("    ")
+					.AppendString("}")
+					sw.WriteLine(.FullText)
+				End With
+				oMySB = Nothing
 			End If	'---End of actually making the files
-
-			Dim oMySB As New oMyStringBuilder()
-			With oMySB
-				.AppendString("    ")
-				.AppendString("}")
-				sw.WriteLine(.FullText)
-			End With
-			oMySB = Nothing
-
 		Next	'---Tables
 
 		sw.WriteLine("}")
@@ -587,11 +578,10 @@ Partial Public Class F_MDIMain
 				Next
 				If RegionStmts Then Me.AddEndRegion()
 
+				If RegionStmts Then Me.AddEndRegion()
+
+				sw.WriteLine("End Class")
 			End If	'---End of actually making the files
-
-			If RegionStmts Then Me.AddEndRegion()
-
-			sw.WriteLine("End Class")
 		Next	'---Tables
 
 		sw.Close()

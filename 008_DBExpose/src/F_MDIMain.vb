@@ -71,8 +71,8 @@ Partial Public Class F_MDIMain
     ''' Win32 imports from user32. The Alias names the exported entry point, so renaming the VB-side
     ''' function does not change which export is bound.
     ''' </summary>
-    Public Declare Function OpenIcon Lib "user32" Alias "OpenIcon" (ByVal hwnd As Long) As Long
-    Public Declare Function SetForegroundWindow Lib "user32" Alias "SetForegroundWindow" (ByVal hwnd As Long) As Long
+    Public Declare Function OpenIcon Lib "user32" Alias "OpenIcon" (ByVal hwnd As IntPtr) As Integer
+    Public Declare Function SetForegroundWindow Lib "user32" Alias "SetForegroundWindow" (ByVal hwnd As IntPtr) As Integer
 
     ''' <summary>
     ''' InitializeComponent must run before any control field is touched; until then every

@@ -103,6 +103,32 @@ Public Class DBaseTests
     End Sub
 
     <Fact>
+    Public Sub AFileGoneBeforeTheBuildIsLeftOutAndTheClassesStillCompile()
+        Dim sTables As String = NewFolder("gone")
+        Dim sOut As String = NewFolder("gone-out")
+        WriteDbf(Path.Combine(sTables, "orders.dbf"), {"ORDER_NO,N,6"})
+        WriteDbf(Path.Combine(sTables, "gone.dbf"), {"GONE_NO,N,6"})
+
+        UI.Run(Sub()
+                   Dim oMain As F_MDIMain = ShowDBaseTab(sTables)
+                   oMain.btndBase_Connect.PerformClick()
+                   oMain.chkPrint.Checked = False
+                   File.Delete(Path.Combine(sTables, "gone.dbf"))
+                   oMain.tabOutput.SelectedTab = oMain.tpgVBClass
+                   oMain.txtVBCFolder.Text = sOut : oMain.txtVBCFilename.Text = "Classes" : oMain.txtVBCClassesPrefix.Text = "cls"
+                   oMain.chkVBCRegionStatements.Checked = True
+                   oMain.btnBuild.PerformClick()
+                   oMain.tabOutput.SelectedTab = oMain.tpgCSharpClass
+                   oMain.txtCSCFolder.Text = sOut : oMain.txtCSCFilename.Text = "Tables" : oMain.txtCSCNamespace.Text = "Shop"
+                   oMain.txtCSCClassesPrefix.Text = "cs"
+                   oMain.btnBuild.PerformClick()
+                   Assert.StartsWith("Error: Unable to instantiate a dBase reader object", UI.LastDialog)
+               End Sub)
+        Out.CompileVB(Path.Combine(sOut, "Classes.vb"))
+        Out.Run("mcs", "-t:library -out:" & sOut & "/Tables.dll " & sOut & "/Tables.cs")
+    End Sub
+
+    <Fact>
     Public Sub DBIOInsertsUpdatesAndDeletesRowsThroughTheDriver()
         Dim sTables As String = NewFolder("dbio")
         WriteDbf(Path.Combine(sTables, "stock.dbf"), {"ITEM,C,10", "QTY,N,5", "BOUGHT,D,8", "OPEN,L,1"}, {"bolt", "3", "20260105", "T"})

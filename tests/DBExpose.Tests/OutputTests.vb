@@ -90,6 +90,26 @@ Public Class OutputTests
     End Sub
 
     <Fact>
+    Public Sub ATableThatCannotBeReadIsLeftOutAndTheClassesStillCompile()
+        Dim sFolder As String = Out.NewFolder("unread")
+        Directory.CreateDirectory(sFolder)
+        Out.Start({"LastOutputTabIndex=1", "VBCFilename=Classes", "VBCFolder=" & sFolder, "VBCRegionStatements=1",
+                   "CSCFilename=Classes", "CSCFolder=" & sFolder, "CSCNamespace=Shop", "CSCClassPrefix=cls"},
+                  Sub(oMain)
+                      Using oConnection As New MySqlConnection("Server=127.0.0.1;Database=dbexpose_work;User ID=dbexpose;Password=dbexpose")
+                          oConnection.Open()
+                          Call New MySqlCommand("DROP TABLE out_lines", oConnection).ExecuteNonQuery()
+                      End Using
+                      oMain.btnBuild.PerformClick()
+                      oMain.tabOutput.SelectedIndex = 2
+                      oMain.btnBuild.PerformClick()
+                      Assert.Equal(2, UI.Dialogs.Where(Function(d) d.Contains("PopulateDataTable method failed")).Count)
+                  End Sub)
+        Out.CompileVB(Path.Combine(sFolder, "Classes.vb"))
+        Out.Run("mcs", "-t:library -out:" & sFolder & "/Classes.dll " & sFolder & "/Classes.cs")
+    End Sub
+
+    <Fact>
     Public Sub NamesAreCheckedBeforeAnythingIsWritten()
         Dim sFolder As String = Out.NewFolder("names")
         Directory.CreateDirectory(sFolder)
@@ -103,7 +123,7 @@ Public Class OutputTests
                       oMain.txtVBMModuleName.Text = "Names"
                       Assert.Equal("Name Error: A name for file name is required", Build(oMain.txtVBMFilename, ""))
                       Assert.Equal("Name Error: A name for file name cannot contain /?:&\*""<>|#%", Build(oMain.txtVBMFilename, "a#b"))
-                      Assert.Equal("Name Error: A name for file name cannot be reserved words CON, AUX, PRN, COM1 or LPT2", Build(oMain.txtVBMFilename, "con"))
+                      Assert.Equal("Name Error: A name for file name cannot be reserved words CON, AUX, PRN, NUL, COM1 to COM9 or LPT1 to LPT9", Build(oMain.txtVBMFilename, "con"))
                       oMain.txtVBMFilename.Text = "Names"
                       Assert.Equal("Name Error: A name for module name cannot be . or ..", Build(oMain.txtVBMModuleName, ".."))
                       oMain.tabOutput.SelectedIndex = 2

@@ -122,7 +122,7 @@ Public Class SqlServerTests
     <Theory>
     <InlineData(False, "SqlTab.mdf", "sa", "x", "A Server Name or Network Address is required")>
     <InlineData(True, "", "sa", "x", "A Database Name or Full Path is required")>
-    <InlineData(True, "SqlTab", "sa", "x", "The Database Name or Full Path does not point to an SQL database")>
+    <InlineData(True, "\data\SqlTab", "sa", "x", "The Database Name or Full Path does not point to an SQL database")>
     <InlineData(True, "SqlTab.mdf", "sa", "", "A Password is required with a User ID")>
     <InlineData(True, "SqlTab.mdf", "", "x", "A User ID is required with a Password")>
     <InlineData(True, "SqlTab.mdf", "sa", "wrong", "Unable to connect to the SQL database" & vbCrLf & vbCrLf & "Login failed")>
