@@ -251,17 +251,17 @@ Public Class C_DBIO_dBase
         End If
 
         Dim savedDataTable As New DataTable
-        savedDataTable = _dataTable             '--Local copy of the DataTable containing the selected data we return to the caller
+        savedDataTable = _dataTable.Copy()      '--Local copy of the DataTable containing the selected data we return to the caller
 
-        Dim objConnection As OleDbConnection = Nothing
-        Dim objDataAdapter As OleDbDataAdapter
+        Dim objConnection As OdbcConnection = Nothing
+        Dim objDataAdapter As OdbcDataAdapter
 
         Try
             '--New database connection
-            objConnection = New OleDbConnection(dbConnectionString)
+            objConnection = New OdbcConnection(dbConnectionString)
 
             '--Retrieve the records into the local dataset object using the SQL query
-            objDataAdapter = New OleDbDataAdapter(_sqlString, objConnection)
+            objDataAdapter = New OdbcDataAdapter(_sqlString, objConnection)
 
             _dataTable.Reset()
 
@@ -332,7 +332,7 @@ Public Class C_DBIO_dBase
         End Try
 
         '--Close datasource and free up resoures
-        objConnection.Dispose()
+        If objConnection IsNot Nothing Then objConnection.Dispose()
 
         Return reply
     End Function
@@ -423,12 +423,12 @@ Public Class C_DBIO_dBase
         If ConnectionReady = False Then
 
         ElseIf _sqlString.Length > 0 Then
-            Dim cb As OleDbCommandBuilder
-            Dim ds As OleDbDataAdapter
+            Dim cb As OdbcCommandBuilder
+            Dim ds As OdbcDataAdapter
 
             Try
-                ds = New OleDbDataAdapter(_sqlString, dbConnectionString)
-                cb = New OleDbCommandBuilder(ds)
+                ds = New OdbcDataAdapter(_sqlString, dbConnectionString)
+                cb = New OdbcCommandBuilder(ds)
 
                 With ds
                     reply = .Update(_dataTable)
@@ -437,7 +437,7 @@ Public Class C_DBIO_dBase
                 End With
 
             Catch ex As Exception
-                ShowError("UseCommandBuilder method failed", ex, _sqlString, "Connection: " & dbConnectionString)
+                ShowError("UseCommandBuilder method failed", ex, _sqlString)
 
             End Try
 
@@ -606,7 +606,7 @@ Public Class C_DBIO_dBase
     End Property
 
     Public ReadOnly Property TableColumnNames() As String()
-        '--Should only be used after DataTable has been filled with OleDb adapter
+        '--Should only be used after DataTable has been filled with Odbc adapter
         Get
             Dim listOcolumns(-1) As String
 
@@ -659,6 +659,7 @@ Public Class C_DBIO_dBase
 
             Catch ex As Exception
                 _errorMsg = ex.Message
+                objConnection.Close()
                 Return reply
 
             End Try
@@ -670,6 +671,9 @@ Public Class C_DBIO_dBase
             For i = 0 To moDatabaseReader.FieldCount - 1
                 reply(i) = moDatabaseReader.GetName(i)
             Next
+
+            moDatabaseReader.Close()
+            objConnection.Close()
 
             Return reply
         End Get
@@ -979,8 +983,8 @@ Public Class C_DBIO_dBase
     Private Sub UpdateTheDatabase(ByVal sqlText As String)
         '--This routine can be used for any statement not returning a set of data
 
-        Dim objConnection As OdbcConnection
-        Dim objCommand As OdbcCommand
+        Dim objConnection As OdbcConnection = Nothing
+        Dim objCommand As OdbcCommand = Nothing
 
         Try
             '--Open database connection
@@ -1000,8 +1004,11 @@ Public Class C_DBIO_dBase
             objConnection.Dispose()
 
         Catch ex As Exception
-            ShowError("UpdateTheDatabase procedure failed", ex,
-                       sqlText, "Connection: " & dbConnectionString)
+            Throw
+
+        Finally
+            If objCommand IsNot Nothing Then objCommand.Dispose()
+            If objConnection IsNot Nothing Then objConnection.Dispose()
 
         End Try
 

@@ -235,7 +235,7 @@ Public Class C_DBIO_Access
         End If
 
         saved_table = New DataTable
-        saved_table = _dataTable
+        saved_table = _dataTable.Copy()
 
         db_connection = Nothing
 
@@ -292,7 +292,7 @@ Public Class C_DBIO_Access
             _dataTable = saved_table
         End Try
 
-        db_connection.Dispose()
+        If db_connection IsNot Nothing Then db_connection.Dispose()
         Return success
     End Function
 
@@ -383,7 +383,7 @@ Public Class C_DBIO_Access
             End With
 
         Catch ex_any As Exception
-            ShowError("UseCommandBuilder method failed", ex_any, _sqlString, "Connection: " & dbConnectionString)
+            ShowError("UseCommandBuilder method failed", ex_any, _sqlString)
         End Try
 
         Return num_updated
@@ -877,7 +877,7 @@ Public Class C_DBIO_Access
         Dim parameter As New OleDbParameter()
         parameter.ParameterName = mtPARAMETER
 
-        If EnclosingChar = mtSINGLE_QUOTE Then
+        If EnclosingChar = mtSINGLE_QUOTE AndAlso Not IsDBNull(Value) Then
             parameter.Value = Convert.ToString(Value)
         ElseIf EnclosingChar = mtPOUND_SIGN AndAlso TypeOf Value Is DateTime Then
             parameter.OleDbType = OleDbType.Date
@@ -897,8 +897,8 @@ Public Class C_DBIO_Access
     Private Sub UpdateTheDatabase(ByVal SqlText As String, ByVal Parameters As List(Of OleDbParameter))
         ' perform any SQL change, update or insert action with positional parameters
 
-        Dim db_connection As OleDbConnection
-        Dim db_command As OleDbCommand
+        Dim db_connection As OleDbConnection = Nothing
+        Dim db_command As OleDbCommand = Nothing
         Dim ex_any As Exception
 
         Try
@@ -922,7 +922,10 @@ Public Class C_DBIO_Access
                 .Dispose()
             End With
         Catch ex_any
-            ShowError("UpdateTheDatabase procedure failed", ex_any, SqlText, "Connection: " & dbConnectionString)
+            Throw
+        Finally
+            If db_command IsNot Nothing Then db_command.Dispose()
+            If db_connection IsNot Nothing Then db_connection.Dispose()
         End Try
 
     End Sub

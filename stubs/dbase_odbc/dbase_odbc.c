@@ -11,7 +11,9 @@
  *   DELETE FROM [NAME] [WHERE ...]
  * NAME is the file name without .dbf, in any case. A WHERE clause is column = value comparisons
  * joined by AND. Values are 'strings' ('' for a quote), numbers, #dates# (M/D/YYYY or YYYY-MM-DD,
- * any time part ignored), True/False and Null. Text is Latin-1 in the file. Backslashes in Dbq
+ * any time part ignored), True/False, Null and ? parameters (bound text, double, date or bit, as
+ * OdbcCommandBuilder sends them). SQLPrepare only reads a SELECT to describe its result; the result
+ * names its table, which OdbcCommandBuilder needs. Text is Latin-1 in the file. Backslashes in Dbq
  * become slashes. No indexes, memo files, locking or transactions.
  * Only the ODBC entry points that unixODBC calls on behalf of Mono's System.Data.Odbc are here
  * (Mono calls the W functions; the driver manager itself calls SQLSetConnectAttr and SQLGetStmtAttr,
@@ -40,15 +42,18 @@ typedef struct {
     char path[1300]; unsigned char *buf; long size;
     int nrec, hdrlen, reclen, nf; fld_t f[MAXF];
 } dbf_t;
+typedef struct { SQLSMALLINT ctype; SQLPOINTER v; SQLLEN *ind; } par_t;   /* a bound ? parameter */
 typedef struct {
     diag_t d; dbc_t *dbc;
     dbf_t *t; int *rows, nrows, cur;   /* result set of a SELECT; t == NULL when none */
+    char table[300];                   /* the table the result set comes from */
     SQLLEN rowcount;
     int gd_col; long gd_off; int gd_done;
+    par_t par[MAXF]; int npar;
 } stmt_t;
 
-enum { T_END, T_WORD, T_NAME, T_STR, T_NUM, T_DATE, T_PUNCT };
-typedef struct { const char *p; int kind; char text[1024]; } lex_t;
+enum { T_END, T_WORD, T_NAME, T_STR, T_NUM, T_DATE, T_PUNCT, T_PARAM };
+typedef struct { const char *p; int kind; char text[1024]; stmt_t *s; int np; } lex_t;
 enum { V_NULL, V_STR, V_NUM, V_DATE, V_BOOL };
 typedef struct { int kind; char text[1024]; } val_t;
 typedef struct { char col[MAXF][64]; val_t v[MAXF]; int fi[MAXF], n; } list_t;   /* fi: field index */
@@ -234,6 +239,9 @@ static int next(lex_t *l)
         memcpy(l->text, p, n);
         p = end;
         l->kind = T_NUM;
+    } else if (*p == '?') {
+        p++;
+        l->kind = T_PARAM;
     } else if (isalpha((unsigned char)*p) || *p == '_') {
         while ((isalnum((unsigned char)*p) || *p == '_' || *p == '$') && n < 1000) l->text[n++] = *p++;
         l->kind = T_WORD;
@@ -257,8 +265,46 @@ static int take_name(lex_t *l, char *out, int size)
     return 1;
 }
 
+/* The value bound to parameter i, as a literal would give it; 0 when none is bound. */
+static int param(stmt_t *s, int i, val_t *v)
+{
+    par_t *p = &s->par[i < s->npar ? i : 0];
+    char *w;
+    if (i >= s->npar || !p->v) return 0;
+    if (p->ind && *p->ind == SQL_NULL_DATA) { v->kind = V_NULL; return 1; }
+    switch (p->ctype) {
+    case SQL_C_WCHAR:
+        w = from_w(p->v, !p->ind || *p->ind == SQL_NTS ? SQL_NTS : *p->ind / 2);
+        snprintf(v->text, sizeof v->text, "%s", w);
+        free(w);
+        v->kind = V_STR;
+        return 1;
+    case SQL_C_DOUBLE:
+        snprintf(v->text, sizeof v->text, "%.15g", *(double *)p->v);
+        v->kind = V_NUM;
+        return 1;
+    case SQL_C_BIT:
+        strcpy(v->text, *(unsigned char *)p->v ? "T" : "F");
+        v->kind = V_BOOL;
+        return 1;
+    case SQL_C_TYPE_DATE: {
+        DATE_STRUCT *d = p->v;
+        snprintf(v->text, sizeof v->text, "%04d-%02d-%02d", d->year, d->month, d->day);
+        v->kind = V_DATE;
+        return 1;
+    }
+    default:
+        return 0;
+    }
+}
+
 static int take_value(lex_t *l, val_t *v)
 {
+    if (l->kind == T_PARAM) {
+        if (!param(l->s, l->np++, v)) return 0;
+        next(l);
+        return 1;
+    }
     if (l->kind == T_STR) v->kind = V_STR;
     else if (l->kind == T_NUM) v->kind = V_NUM;
     else if (l->kind == T_DATE) v->kind = V_DATE;
@@ -389,6 +435,8 @@ static SQLRETURN run_sql(stmt_t *s, const char *sql)
     unsigned char *r;
 
     l.p = sql;
+    l.s = s;
+    l.np = 0;
     next(&l);
     if (is_kw(&l, "SELECT")) op = 'S';
     else if (is_kw(&l, "INSERT")) op = 'I';
@@ -427,6 +475,7 @@ static SQLRETURN run_sql(stmt_t *s, const char *sql)
 
     if (!(t = load_dbf(s, table))) goto done;
     if (op == 'S') {
+        snprintf(s->table, sizeof s->table, "%s", table);
         s->t = t;
         s->rows = malloc(sizeof(int) * (t->nrec + 1));
         for (i = 0; i < t->nrec; i++) if (*rec(t, i) != '*') s->rows[s->nrows++] = i;
@@ -671,6 +720,31 @@ SQLRETURN SQL_API SQLExecDirectW(SQLHSTMT h, SQLWCHAR *text, SQLINTEGER len)
     return rc;
 }
 
+/* Prepares only to describe the result: a SELECT is read now; there is no SQLExecute. */
+SQLRETURN SQL_API SQLPrepareW(SQLHSTMT h, SQLWCHAR *text, SQLINTEGER len)
+{
+    stmt_t *s = h;
+    char *sql = from_w(text, len);
+    SQLRETURN rc = SQL_SUCCESS;
+    clear(s);
+    close_cursor(s);
+    s->rowcount = -1;
+    if (strncasecmp(sql + strspn(sql, " \t\r\n"), "SELECT", 6) == 0) rc = run_sql(s, sql);
+    free(sql);
+    return rc;
+}
+
+SQLRETURN SQL_API SQLBindParameter(SQLHSTMT h, SQLUSMALLINT i, SQLSMALLINT io, SQLSMALLINT ctype, SQLSMALLINT sqltype,
+                                   SQLULEN size, SQLSMALLINT digits, SQLPOINTER v, SQLLEN max, SQLLEN *ind)
+{
+    stmt_t *s = h;
+    clear(s);
+    if (i < 1 || i > MAXF) return err(s, "07009", "Invalid descriptor index %d.", i);
+    s->par[i - 1] = (par_t){ ctype, v, ind };
+    if (i > s->npar) s->npar = i;
+    return SQL_SUCCESS;
+}
+
 SQLRETURN SQL_API SQLNumResultCols(SQLHSTMT h, SQLSMALLINT *n)
 {
     stmt_t *s = h;
@@ -729,7 +803,8 @@ SQLRETURN SQL_API SQLColAttributeW(SQLHSTMT h, SQLUSMALLINT col, SQLUSMALLINT fi
     switch (field) {
     case SQL_DESC_NAME: case SQL_COLUMN_NAME: case SQL_DESC_LABEL: case SQL_DESC_BASE_COLUMN_NAME: text = f->name; break;
     case SQL_DESC_TYPE_NAME: case SQL_DESC_LOCAL_TYPE_NAME: text = type_name(f); break;
-    case SQL_DESC_TABLE_NAME: case SQL_DESC_BASE_TABLE_NAME: case SQL_DESC_SCHEMA_NAME: case SQL_DESC_CATALOG_NAME:
+    case SQL_DESC_TABLE_NAME: case SQL_DESC_BASE_TABLE_NAME: text = s->table; break;
+    case SQL_DESC_SCHEMA_NAME: case SQL_DESC_CATALOG_NAME:
     case SQL_DESC_LITERAL_PREFIX: case SQL_DESC_LITERAL_SUFFIX: text = ""; break;
     case SQL_DESC_CONCISE_TYPE: case SQL_DESC_TYPE:
         n = sql_type(f);

@@ -118,14 +118,40 @@ Public Class DBaseTests
                    Assert.True(oDB.UpdateRow(oTable, 1, "[ITEM] = 'nut''s'"))
                    Assert.True(oDB.DeleteRow(oTable, "[ITEM] = 'bolt'"))
                    Assert.Equal(0, UI.Dialogs.Count)
-                   oDB.DeleteRow(oTable, "[SIZE] = 4")
-                   Assert.StartsWith("C_DBIO_DBASE: UpdateTheDatabase procedure failed", UI.LastDialog)
+                   Assert.False(oDB.DeleteRow(oTable, "[SIZE] = 4"))
+                   Assert.Equal(1, UI.Dialogs.Count)
+                   Assert.StartsWith("C_DBIO_DBASE: DeleteRow method failed", UI.LastDialog)
                End Sub)
 
         Dim oRow As DataRow = ReadTable(sTables, "stock").Rows.Cast(Of DataRow).Single
         Assert.Equal({"nut's", "40", "2026-02-28", "False"},
                      {oRow(0), oRow(1), CDate(oRow(2)).ToString("yyyy-MM-dd"), oRow(3)}.Select(Function(v) v.ToString))
         Assert.Empty(New C_DBIO_dBase(sTables & "\missing.dbf").TableNames)
+    End Sub
+
+    <Fact>
+    Public Sub DBIOFillsTheTableAndInsertsItsNewRowsThroughTheCommandBuilder()
+        Dim sTables As String = NewFolder("fill")
+        WriteDbf(Path.Combine(sTables, "stock.dbf"), {"ITEM,C,10", "QTY,N,5", "BOUGHT,D,8", "OPEN,L,1"}, {"bolt", "3", "20260105", "T"})
+        Dim oDB As New C_DBIO_dBase(sTables & "\stock.dbf")
+        oDB.DatabaseTableName(True) = "stock"
+        UI.Run(Sub()
+                   Assert.True(oDB.PopulateDataTable(False), oDB.ErrorMessage)
+                   Assert.Equal({"ITEM", "QTY", "BOUGHT", "OPEN"}, oDB.TableColumnNames)
+                   oDB.FilledDataTable.Rows.Add("nut", 12, New Date(2026, 2, 28), False)
+                   Assert.Equal(1, oDB.UseCommandBuilder())
+                   Assert.Equal(0, UI.Dialogs.Count)
+               End Sub)
+        Assert.Equal({"bolt", "nut"}, ReadTable(sTables, "stock").Rows.Cast(Of DataRow).Select(Function(r) r("ITEM").ToString))
+
+        ' A failed fill keeps the rows read before; a folder the connection string cannot hold fails too.
+        oDB.SQLString = "SELECT * FROM [missing]"
+        Assert.False(oDB.PopulateDataTable(False))
+        Assert.Contains("could not find the object 'missing'", oDB.ErrorMessage)
+        Assert.Equal(2, oDB.FilledDataTable.Rows.Count)
+        Dim sOdd As String = NewFolder("fill;odd")
+        WriteDbf(Path.Combine(sOdd, "stock.dbf"), {"ITEM,C,10"})
+        Assert.False(New C_DBIO_dBase(sOdd & "\stock.dbf") With {.SQLString = "SELECT * FROM [stock]"}.PopulateDataTable(False))
     End Sub
 
     <Fact>
