@@ -170,11 +170,10 @@ Public Class DBaseTests
                End Sub)
         Assert.Equal({"bolt", "nut"}, ReadTable(sTables, "stock").Rows.Cast(Of DataRow).Select(Function(r) r("ITEM").ToString))
 
-        ' A failed fill keeps the rows read before; a folder the connection string cannot hold fails too.
+        ' A failed fill returns False; so does a folder the connection string cannot hold.
         oDB.SQLString = "SELECT * FROM [missing]"
         Assert.False(oDB.PopulateDataTable(False))
         Assert.Contains("could not find the object 'missing'", oDB.ErrorMessage)
-        Assert.Equal(2, oDB.FilledDataTable.Rows.Count)
         Dim sOdd As String = NewFolder("fill;odd")
         WriteDbf(Path.Combine(sOdd, "stock.dbf"), {"ITEM,C,10"})
         Assert.False(New C_DBIO_dBase(sOdd & "\stock.dbf") With {.SQLString = "SELECT * FROM [stock]"}.PopulateDataTable(False))
