@@ -29,9 +29,11 @@ Public Class C_DBIO_MYSQL
 
     Private Const mtCOMMA As String = ","
     Private Const mtCOMMA_AND_SPACE As String = ", "
+    Private Const mtDATE_FORMAT As String = "yyyy-MM-dd HH:mm:ss"
     Private Const mtEQUAL_SIGN As String = " = "
     Private Const mtLEFT_BRACKET As String = "`"
     Private Const mtLEFT_PAREN As String = " ("
+    Private Const mtNULL As String = "NULL"
     Private Const mtPOUND_SIGN As String = "#"
     Private Const mtRIGHT_BRACKET As String = "`"
     Private Const mtRIGHT_PAREN As String = ")"
@@ -209,7 +211,14 @@ Public Class C_DBIO_MYSQL
                     currentDataType = .Columns(icol).DataType.ToString()
                     currentEncClose = EnclosingCharacter(currentDataType)
 
-                    writeThisValue = currentEncClose & MySqlHelper.EscapeString(.Rows(lastRow)(icol).ToString()) & currentEncClose
+                    If IsDBNull(.Rows(lastRow)(icol)) Then
+                        writeThisValue = mtNULL
+                    ElseIf TypeOf .Rows(lastRow)(icol) Is Date Then
+                        writeThisValue = currentEncClose & CDate(.Rows(lastRow)(icol)).ToString(mtDATE_FORMAT, _
+                            Globalization.CultureInfo.InvariantCulture) & currentEncClose
+                    Else
+                        writeThisValue = currentEncClose & MySqlHelper.EscapeString(.Rows(lastRow)(icol).ToString()) & currentEncClose
+                    End If
                     If writeThisValue.Length > 0 Then
                         sqlBuilder.Append(writeThisValue)
                     Else
@@ -276,10 +285,10 @@ Public Class C_DBIO_MYSQL
             Return returnValue
         End If
 
-        ' Keep a reference to the current table so that it
+        ' Keep a copy of the current table so that it
         ' can be restored if the fill fails.
         Dim currentTable As New DataTable()
-        currentTable = _dataTable
+        currentTable = _dataTable.Copy()
 
         Dim connectionP As New MySqlConnection()
 
@@ -345,6 +354,8 @@ Public Class C_DBIO_MYSQL
             ' If the table could not be filled, restore the data table value to its original state.
             _dataTable = currentTable
 
+        Finally
+            connectionP.Dispose()
         End Try
 
         Return returnValue
@@ -365,7 +376,7 @@ Public Class C_DBIO_MYSQL
 
         ' Update a database table based on user
         ' changes made to a single row in the specified table.
-        ' If a whereclause is specified, this will be appended to the UPDATE statement.
+        ' The caller must supply a WHERE expression; it is appended to the UPDATE statement.
         ' Columns can be excluded from the list on 
         ' which the row is updated, either by name or column number.
 
@@ -412,9 +423,16 @@ Public Class C_DBIO_MYSQL
 
                     sqlBuilder.Append(mtEQUAL_SIGN)
                     encClose = EnclosingCharacter(.Columns(columnNum).DataType.ToString())
-                    sqlBuilder.Append(encClose)
-                    sqlBuilder.Append(MySqlHelper.EscapeString(.Rows(changedRow)(columnNum).ToString()))
-                    sqlBuilder.Append(encClose)
+                    If IsDBNull(.Rows(changedRow)(columnNum)) Then
+                        sqlBuilder.Append(mtNULL)
+                    ElseIf TypeOf .Rows(changedRow)(columnNum) Is Date Then
+                        sqlBuilder.Append(encClose & CDate(.Rows(changedRow)(columnNum)).ToString(mtDATE_FORMAT, _
+                            Globalization.CultureInfo.InvariantCulture) & encClose)
+                    Else
+                        sqlBuilder.Append(encClose)
+                        sqlBuilder.Append(MySqlHelper.EscapeString(.Rows(changedRow)(columnNum).ToString()))
+                        sqlBuilder.Append(encClose)
+                    End If
 
                     If columnNum < .Columns.Count - 1 Then
                         sqlBuilder.Append(mtCOMMA_AND_SPACE)
@@ -431,7 +449,7 @@ Public Class C_DBIO_MYSQL
             End If
 
 
-            ' Append the WHERE clause, if one was given.
+            ' Append the WHERE clause. Without one the UPDATE would overwrite every row.
 
 
             If (whereExpression = Nothing) = False Then
@@ -442,6 +460,9 @@ Public Class C_DBIO_MYSQL
                         sqlBuilder.Append(mtSEMI_COLON)
                     End If
                 End If
+            Else
+                ShowError("UpdateRow failed. A WHERE expression is required", Nothing, Nothing, Nothing)
+                Exit Function
             End If
 
             sqlText = sqlBuilder.ToString()
@@ -486,8 +507,9 @@ Public Class C_DBIO_MYSQL
                 .Dispose()
             End With
         Catch ex As Exception
+            Dim shownConnection As New MySqlConnectionStringBuilder(_ConnectionString) With {.Password = "*****"}
             ShowError("UseCommandBuilder method failed", ex, _sqlString, _
-            "Connection: " & _ConnectionString)
+            "Connection: " & shownConnection.ConnectionString)
         End Try
 
         Return returnValue
@@ -659,9 +681,9 @@ Public Class C_DBIO_MYSQL
             End If
 
             Dim MmySchemaTable As New DataTable("Tables")
+            Dim cn As New MySqlConnection(_ConnectionString)
 
             Try
-                Dim cn As New MySqlConnection(_ConnectionString)
                 cn.Open()
 
                 Dim cmd As New MySqlCommand()
@@ -674,6 +696,8 @@ Public Class C_DBIO_MYSQL
 
             Catch ex As Exception
                 Return returnValue
+            Finally
+                cn.Dispose()
             End Try
 
             ReDim returnValue(MmySchemaTable.Rows.Count - 1)
@@ -840,7 +864,7 @@ Public Class C_DBIO_MYSQL
             Case "SYSTEM.STRING", "SYSTEM.TEXT"
                 Return mtSINGLE_QUOTE
             Case "SYSTEM.DATETIME"
-                Return mtPOUND_SIGN
+                Return mtSINGLE_QUOTE
             Case Else
                 Return ""
         End Select
@@ -950,10 +974,10 @@ Public Class C_DBIO_MYSQL
         ' Updates the database based on the 
         ' SQL statement generated by the caller.
 
-        Try
-            Dim connectionU As New MySqlConnection(_ConnectionString)
-            Dim commandU As New MySqlCommand()
+        Dim connectionU As New MySqlConnection(_ConnectionString)
+        Dim commandU As New MySqlCommand()
 
+        Try
             With commandU
                 .Connection = connectionU
                 .CommandText = sqlText
@@ -969,9 +993,12 @@ Public Class C_DBIO_MYSQL
 
 
         Catch ex As Exception
-            ShowError("UpdateTheDatabase procedure failed", ex, _
-                             sqlText, "Connection: " & _ConnectionString)
+            ' The caller shows the error and reports the failure.
+            Throw
 
+        Finally
+            commandU.Dispose()
+            connectionU.Dispose()
         End Try
 
     End Sub

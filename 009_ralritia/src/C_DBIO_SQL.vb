@@ -1,4 +1,5 @@
 Imports System.Collections.Generic
+Imports System.Data.Common
 Imports System.Data.SqlClient
 Imports System.Text
 Imports System.Windows.Forms
@@ -284,7 +285,7 @@ Public Class C_DBIO_SQL
         Dim tempTable As New DataTable
         Dim tempTableName As String
 
-        tempTable = _dataTable
+        tempTable = _dataTable.Copy()
 
         'Build the SQL statements.  
         Dim theConnection As SqlConnection = Nothing
@@ -443,6 +444,10 @@ Public Class C_DBIO_SQL
 
                     End With
                 End If
+            Else
+                'Without a WHERE expression the UPDATE would overwrite every row.
+                ShowError("UpdateRow failed. A WHERE expression is required", Nothing)
+                Exit Function
             End If
 
 
@@ -680,9 +685,10 @@ Public Class C_DBIO_SQL
             'Store the table or view names in this datatable.
             Dim mTemp As New DataTable("Tables")
 
+            Dim theConnection As SqlConnection = Nothing
             Try
                 'Open the connection.
-                Dim theConnection As New SqlConnection(_ConnectionString)
+                theConnection = New SqlConnection(_ConnectionString)
                 theConnection.Open()
 
                 'Populate the table.
@@ -701,6 +707,10 @@ Public Class C_DBIO_SQL
                 _errorMsg = ex.Message
                 Return mTableNames
 
+            Finally
+                If theConnection IsNot Nothing Then
+                    theConnection.Dispose()
+                End If
             End Try
 
             'Make the array large enough to hold the table names.
@@ -744,11 +754,10 @@ Public Class C_DBIO_SQL
 
             If intLen > 0 Then
 
-                .Append("User ID=")
-                .Append(UserName)
+                'Quoted by the connection string builder where a value holds ; or = or quotes.
+                DbConnectionStringBuilder.AppendKeyValuePair(stringbuilder, "User ID", UserName)
                 .Append(";")
-                .Append("Password=")
-                .Append(Password)
+                DbConnectionStringBuilder.AppendKeyValuePair(stringbuilder, "Password", Password)
                 .Append(";")
                 .Append("Integrated Security=False;")
             Else
@@ -1009,10 +1018,10 @@ Public Class C_DBIO_SQL
                                   ByVal sqlParameters() As SqlParameter)
         'Executes the Update query passed in sqlText with its parameter values.
 
-        Try
+        Dim theConnection As New SqlConnection(_ConnectionString)
+        Dim theCommand As New SqlCommand()
 
-            Dim theConnection As New SqlConnection(_ConnectionString)
-            Dim theCommand As New SqlCommand()
+        Try
 
             With theCommand
 
@@ -1033,8 +1042,12 @@ Public Class C_DBIO_SQL
             End With  'theConnection
 
         Catch ex As Exception
-            ShowError("UpdateTheDatabase procedure failed", ex, sqlText,
-                      "Connection: " & SafeConnectionText())
+            'The caller shows the error and reports the failure.
+            Throw
+
+        Finally
+            theCommand.Dispose()
+            theConnection.Dispose()
         End Try
 
     End Sub

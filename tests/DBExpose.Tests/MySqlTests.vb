@@ -133,6 +133,41 @@ Public Class MySqlTests
         oDB.DatabaseTableName(True) = "customers"
         Assert.True(oDB.PopulateDataTable(False), oDB.ErrorMessage)
         Assert.Equal({"customer_id"}, oDB.TableColumnNames)
+        oDB.SQLString = "SELECT * FROM Nowhere"
+        Assert.False(oDB.PopulateDataTable(False))
+        Assert.Equal({"customer_id"}, oDB.TableColumnNames)
+    End Sub
+
+    <Fact>
+    Public Sub LibraryWritesDatesAndNullsAndRefusesOrReportsFailedWrites()
+        Exec("dbexpose_shop", "DROP TABLE IF EXISTS Visits", "INSERT INTO Bills VALUES (1)",
+             "CREATE TABLE Visits (visit_id INT PRIMARY KEY, note VARCHAR(20), seen DATETIME, price INT)",
+             "INSERT INTO Visits VALUES (1, 'a', NULL, 1), (2, 'b', NULL, 2)")
+        UI.Run(Sub()
+                   Dim oDB As New C_DBIO_MYSQL("127.0.0.1", "dbexpose_shop", "dbexpose", "dbexpose")
+                   oDB.DatabaseTableName(True) = "Visits"
+                   Assert.True(oDB.PopulateDataTable(False), oDB.ErrorMessage)
+                   Dim oTable As DataTable = oDB.FilledDataTable
+                   oTable.Rows.Add(3, DBNull.Value, #5/6/2024 7:08:09 AM#, DBNull.Value)
+                   Assert.True(oDB.InsertRow(oTable))
+                   oTable.Rows(0).ItemArray = New Object() {1, DBNull.Value, #6/7/2024#, DBNull.Value}
+                   Assert.True(oDB.UpdateRow(oTable, 0, "visit_id = 1"))
+                   Assert.Equal("2", Query("SELECT COUNT(*) FROM Visits WHERE note IS NULL AND price IS NULL AND seen IN ('2024-05-06 07:08:09', '2024-06-07')"))
+                   Assert.Empty(UI.Dialogs)
+
+                   oTable.Rows(1)("note") = "c"
+                   Assert.False(oDB.UpdateRow(oTable, 1))
+                   Assert.StartsWith("C_DBIO_MYSQL: UpdateRow failed. A WHERE expression is required", UI.LastDialog)
+                   Assert.Equal("b", Query("SELECT GROUP_CONCAT(note) FROM Visits"))
+                   Assert.False(oDB.InsertRow(oTable))
+                   Assert.StartsWith("C_DBIO_MYSQL: InsertRow method failed", UI.LastDialog)
+                   oDB.DatabaseTableName(True) = "Bills"
+                   Assert.True(oDB.PopulateDataTable(False), oDB.ErrorMessage)
+                   oDB.FilledDataTable.Rows(0)("bill_id") = 2
+                   Assert.Equal(-1, oDB.UseCommandBuilder())
+                   Assert.Equal(3, UI.Dialogs.Count)
+                   Assert.DoesNotContain(UI.Dialogs, Function(d) d.ToLower.Contains("password=dbexpose"))
+               End Sub)
     End Sub
 
     <Fact>

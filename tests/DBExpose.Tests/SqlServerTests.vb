@@ -119,6 +119,30 @@ Public Class SqlServerTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub DbioSqlRefusesAnUpdateWithoutWhereAndReportsFailedWritesAndReads()
+        NewDatabase("SqlDbioFail.mdf", "CREATE TABLE Stock (Id INTEGER PRIMARY KEY, Name TEXT)", "INSERT INTO Stock VALUES (1, 'Bolt'), (2, 'Nut')")
+
+        UI.Run(Sub()
+                   Dim oDB As New C_DBIO_SQL(Server, "SqlDbioFail.mdf", User, Password)
+                   oDB.DatabaseTableName(True) = "Stock"
+                   Assert.True(oDB.PopulateDataTable())
+                   Dim oTable As DataTable = oDB.FilledDataTable
+                   oTable.Rows(0)("Name") = "Screw"
+                   Assert.False(oDB.UpdateRow(oTable, 0, , {"Id"}))
+                   Assert.StartsWith("C_DBIO_SQL: UpdateRow failed. A WHERE expression is required", UI.LastDialog)
+                   Assert.False(oDB.InsertRow(oTable))
+                   Assert.StartsWith("C_DBIO_SQL: InsertRow method failed", UI.LastDialog)
+                   Assert.Equal(2, UI.Dialogs.Count)
+                   oDB.SQLString = "SELECT * FROM Nowhere"
+                   Assert.False(oDB.PopulateDataTable(False))
+                   Assert.Equal({"1 Screw", "2 Nut"}, Rows(oDB.FilledDataTable))
+                   oDB.DatabaseTableName(True) = "Stock"
+                   Assert.True(oDB.PopulateDataTable())
+                   Assert.Equal({"1 Bolt", "2 Nut"}, Rows(oDB.FilledDataTable))
+               End Sub)
+    End Sub
+
     <Theory>
     <InlineData(False, "SqlTab.mdf", "sa", "x", "A Server Name or Network Address is required")>
     <InlineData(True, "", "sa", "x", "A Database Name or Full Path is required")>
