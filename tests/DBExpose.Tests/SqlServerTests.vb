@@ -92,6 +92,34 @@ Public Class SqlServerTests
     End Sub
 
     <Fact>
+    Public Sub ATableDroppedBeforeTheBuildIsLeftOutAndTheClassesStillCompile()
+        NewDatabase("SqlGone.mdf", "CREATE TABLE Customers (Id INTEGER)", "CREATE TABLE Gone (Id INTEGER)")
+        Dim sFolder As String = Out.NewFolder("sql-gone")
+        Directory.CreateDirectory(sFolder)
+
+        UI.Run(Sub()
+                   Dim oMain As F_MDIMain = SqlTab("SqlGone.mdf", User, Password)
+                   oMain.btnSQL_Connect.PerformClick()
+                   oMain.chkPrint.Checked = False
+                   Using oConn As New SqlConnection(ConnStr("SqlGone.mdf"))
+                       oConn.Open()
+                       Call New SqlCommand("DROP TABLE Gone", oConn).ExecuteNonQuery()
+                   End Using
+                   oMain.tabOutput.SelectedIndex = 1
+                   oMain.txtVBCFilename.Text = "Classes" : oMain.txtVBCFolder.Text = sFolder : oMain.txtVBCClassesPrefix.Text = "cls"
+                   oMain.chkVBCRegionStatements.Checked = True
+                   oMain.btnBuild.PerformClick()
+                   oMain.tabOutput.SelectedIndex = 2
+                   oMain.txtCSCFilename.Text = "Classes" : oMain.txtCSCFolder.Text = sFolder : oMain.txtCSCNamespace.Text = "Shop"
+                   oMain.txtCSCClassesPrefix.Text = "cs"
+                   oMain.btnBuild.PerformClick()
+                   Assert.Equal(2, UI.Dialogs.Where(Function(d) d.Contains("PopulateDataTable method failed")).Count)
+               End Sub)
+        Out.CompileVB(Path.Combine(sFolder, "Classes.vb"))
+        Out.Run("mcs", "-t:library -out:" & sFolder & "/Classes.dll " & sFolder & "/Classes.cs")
+    End Sub
+
+    <Fact>
     Public Sub DbioSqlReadsListsInsertsUpdatesDeletesAndSavesWithTheCommandBuilder()
         NewDatabase("SqlDbio.mdf", "CREATE TABLE Stock (Id INTEGER PRIMARY KEY, Name TEXT, Qty INTEGER)", "INSERT INTO Stock VALUES (1, 'Bolt', 5)")
 
