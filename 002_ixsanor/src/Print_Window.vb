@@ -12,10 +12,12 @@ Public Class Print_Window
     'dimension variables
     '----------------------------------------------
     Private _checkPrint As Integer                  'integer used for the print routine to keep track of what's being printed.
+    Private _checkEnd As Integer                    'character after the last one to print: the text's end, or the selection's.
+    Private _checkPage As Integer                   'pages laid out so far, for a chosen page range.
     ''' <summary>
-    ''' Holds the full file name chosen last, not just its folder.
+    ''' Holds the folder of the file chosen last.
     ''' </summary>
-    Private _lastSavePath As String = ""            'string name of the last output sent to a save file.
+    Private _lastSavePath As String = ""            'folder of the last output sent to a save file.
     Private _loadingForm As Boolean = True          'set to allow initialization on load
     ''' <summary>
     ''' A default source lets InitializeWindow read SourceType even when no other source has been
@@ -123,14 +125,14 @@ Public Class Print_Window
             .Title = "Save Print Document"
             .ValidateNames = True
             If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                ' EndsWith is case-sensitive here. Only a name ending in lower-case ".rtf" is
-                ' saved as rich text; any other name, ".RTF" included, is written as plain text.
-                If (.FileName.EndsWith(".rtf")) Then
+                ' A name ending in ".rtf", in any case, is saved as rich text; any other name is
+                ' written as plain text.
+                If (.FileName.EndsWith(".rtf", StringComparison.OrdinalIgnoreCase)) Then
                     rtbText.SaveFile(.FileName, RichTextBoxStreamType.RichText)
                 Else
                     rtbText.SaveFile(.FileName, RichTextBoxStreamType.PlainText)
                 End If
-                _lastSavePath = .FileName
+                _lastSavePath = IO.Path.GetDirectoryName(.FileName)
             End If
         End With
         rtbText.Focus()
@@ -158,8 +160,7 @@ Public Class Print_Window
     '-------------------------------
     Private Sub Preview_Click(ByVal sender As System.Object, _
                                             ByVal e As System.EventArgs) Handles Preview.Click
-        ' The document name is assigned to the print document only here. A print started before
-        ' any preview uses whatever name the document already had.
+        ' The document name is assigned to the print document here and before each print.
         _printDocument.DocumentName = _documentName
         ' Mono's preview leaves its own print controller on the document; putting the old one back
         ' keeps a later Print going to the printer.
@@ -182,6 +183,7 @@ Public Class Print_Window
         'print
         With _printDialog
             If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                _printDocument.DocumentName = _documentName
                 ' Print raises BeginPrint once and then PrintPage until HasMorePages is False.
                 _printDocument.Print()
             End If
@@ -222,14 +224,21 @@ Public Class Print_Window
     '--------------------------------------------------------------------
     Private Sub _printDocument_BeginPrint(ByVal sender As Object, _
                                             ByVal e As System.Drawing.Printing.PrintEventArgs) Handles _printDocument.BeginPrint
-        'start printing at character 0
+        'start printing at character 0, or at the selection if the user chose to print only that
         _checkPrint = 0
+        _checkEnd = rtbText.TextLength
+        _checkPage = 0
+        If _printDocument.PrinterSettings.PrintRange = PrintRange.Selection Then
+            _checkPrint = rtbText.SelectionStart
+            ' The selected text's length, as Mono's SelectionLength counts each line break in it twice.
+            _checkEnd = rtbText.SelectionStart + rtbText.SelectedText.Length
+        End If
     End Sub
 
     ''' <summary>
     ''' Each call prints one page, starting at the character offset left by the previous page.
-    ''' BeginPrint resets that offset to 0, so each preview or print starts from the first character
-    ''' instead of where the last run stopped.
+    ''' BeginPrint resets that offset to 0 (or to the selection's start), so each preview or print
+    ''' starts from the first character instead of where the last run stopped.
     ''' </summary>
     Private Sub _printDocument_PrintPage(ByVal sender As Object, _
                                             ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles _printDocument.PrintPage
@@ -241,11 +250,24 @@ Public Class Print_Window
         'this allows us to populate this rich textbox and print
         'without the user seeing any of it.
         '-----------------------------------------------------------------
-        _checkPrint = rtbText.Print(_checkPrint, rtbText.TextLength, e)
+        Dim oSettings As PrinterSettings = _printDocument.PrinterSettings
+        ' For a chosen page range, the pages before its first are laid out with nothing drawn.
+        If oSettings.PrintRange = PrintRange.SomePages Then
+            Dim oState As Drawing2D.GraphicsState = e.Graphics.Save()
+            e.Graphics.SetClip(RectangleF.Empty)
+            Do While _checkPage < oSettings.FromPage - 1 AndAlso _checkPrint < _checkEnd
+                _checkPrint = rtbText.Print(_checkPrint, _checkEnd, e)
+                _checkPage += 1
+            Loop
+            e.Graphics.Restore(oState)
+        End If
+        _checkPrint = rtbText.Print(_checkPrint, _checkEnd, e)
+        _checkPage += 1
         ' The returned offset becomes the start of the next page. For example, with 5000
         ' characters, a first page ending at 2300 gives 2300 < 5000, so another page follows. With
-        ' empty text, TextLength is 0, so any non-negative return ends after one page.
-        If (_checkPrint < rtbText.TextLength) Then
+        ' empty text, TextLength is 0, so any non-negative return ends after one page. A chosen
+        ' page range also ends at its last page.
+        If (_checkPrint < _checkEnd) AndAlso Not (oSettings.PrintRange = PrintRange.SomePages AndAlso _checkPage >= oSettings.ToPage) Then
             e.HasMorePages = True
         Else
             e.HasMorePages = False
@@ -383,7 +405,7 @@ Public Class Print_Window
     End Property
 
     '-------------------------------------------------------
-    'eBottomMargin - value for Bottom margin. Valid range of values is -22.0 to 22.0.
+    'eBottomMargin - value for Bottom margin. Valid range of values is 0.0 to 22.0.
     '-------------------------------------------------------
     Public Property BottomMargin() As Single
         Get
@@ -391,10 +413,11 @@ Public Class Print_Window
             BottomMargin = _marginBottom / 100
         End Get
         Set(ByVal Value As Single)
-            ' Top and bottom accept -22 to 22, whereas left and right are clamped at 0 below.
+            ' Clamped to 0 through 22 like the other margins: the page settings' Margins take no
+            ' value below 0.
             Select Case Value
-                Case Is < -22.0#
-                    Value = -22.0#
+                Case Is < 0.0#
+                    Value = 0#
                 Case Is > 22.0#
                     Value = 22.0#
             End Select
@@ -454,7 +477,7 @@ Public Class Print_Window
     End Property
 
     '-------------------------------------------------------
-    'eTopMargin - value for Top margin. Valid range of values is -22.0 to 22.0.
+    'eTopMargin - value for Top margin. Valid range of values is 0.0 to 22.0.
     '-------------------------------------------------------
     Public Property TopMargin() As Single
         Get
@@ -462,8 +485,8 @@ Public Class Print_Window
         End Get
         Set(ByVal Value As Single)
             Select Case Value
-                Case Is < -22.0#
-                    Value = -22.0#
+                Case Is < 0.0#
+                    Value = 0#
                 Case Is > 22.0#
                     Value = 22.0#
             End Select

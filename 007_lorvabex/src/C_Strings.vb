@@ -245,8 +245,9 @@ Public Class C_Strings
         Select Case RawString.Length
             Case 0
             Case Else
-                ' Reverses RemoveQuotes.
-                RawString = RawString.Replace(Chr(10), Chr(34))
+                ' Reverses RemoveQuotes. Its marker is Chr(14), as in RemoveSpecialChar, so real line
+                ' feeds stay line feeds.
+                RawString = RawString.Replace(Chr(14), Chr(34))
                 RawString = RawString.Replace(Chr(12), Chr(39))
         End Select
 
@@ -257,7 +258,7 @@ Public Class C_Strings
         Select Case RawString.Length
             Case 0
             Case Else
-                RawString = RawString.Replace(Chr(34), Chr(10))
+                RawString = RawString.Replace(Chr(34), Chr(14))
                 RawString = RawString.Replace(Chr(39), Chr(12))
         End Select
 

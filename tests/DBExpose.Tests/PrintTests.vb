@@ -114,6 +114,71 @@ Public Class PrintTests
         File.Delete(sPdf)
     End Sub
 
+    <Fact>
+    Public Sub PrintGivesOnlyTheChosenPagesOrTheSelection()
+        Dim sFolder As String = Out.NewFolder("print-range")
+        Directory.CreateDirectory(sFolder)
+        Dim sPdfFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim NoSpace = Function(sText As String) Text.RegularExpressions.Regex.Replace(sText, "\s", "")
+        For Each sRange As String In {"Pa&ges", "&Selection"}
+            Dim sBefore() As String = If(Directory.Exists(sPdfFolder), Directory.GetFiles(sPdfFolder), {})
+            Dim sWanted As String = ""
+            Out.Start({"LastOutputTabIndex=1", "Print=1", "VBCFilename=Tables", "VBCFolder=" & sFolder, "VBCRegionStatements=1"},
+                      Sub(oMain)
+                          UI.OnDialog = Sub(oDialog)
+                                            If TypeOf oDialog Is Print_Window Then
+                                                Dim oText As RichTextBoxPrintCtrl = oDialog.Controls.OfType(Of RichTextBoxPrintCtrl).Single
+                                                oText.Select(100, 200)
+                                                sWanted = If(sRange = "Pa&ges", oText.Text, oText.SelectedText)
+                                                oDialog.Controls.OfType(Of Button).Single(Function(b) b.Text = "Print").PerformClick()
+                                            ElseIf oDialog.Text = "Print" Then
+                                                ' Pages 2 to 2 (typing in them picks Pages), then the range.
+                                                For Each oBox As TextBox In AllControls(oDialog).OfType(Of TextBox).Where(Function(b) TypeOf b.Parent Is GroupBox)
+                                                    oBox.Text = "2"
+                                                Next
+                                                AllControls(oDialog).OfType(Of RadioButton).Single(Function(r) r.Text = sRange).Checked = True
+                                                AllControls(oDialog).OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick()
+                                            End If
+                                        End Sub
+                          oMain.btnBuild.PerformClick()
+                      End Sub)
+
+            Dim sPdf As String = Nothing
+            For i As Integer = 1 To 100
+                If Directory.Exists(sPdfFolder) Then sPdf = Directory.GetFiles(sPdfFolder).Except(sBefore).FirstOrDefault
+                If sPdf IsNot Nothing AndAlso File.ReadAllText(sPdf).Contains("%%EOF") Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.NotNull(sPdf)
+            Assert.Contains("Pages:           1", Out.Run("pdfinfo", sPdf))
+            Dim sPrinted As String = NoSpace(Out.Run("pdftotext", sPdf & " -"))
+            If sRange = "Pa&ges" Then
+                ' Page 2 of 2: the end of the text, without the header at the top of page 1.
+                Assert.EndsWith(sPrinted, NoSpace(sWanted))
+                Assert.EndsWith("EndClass", sPrinted)
+                Assert.DoesNotContain("VBClassExposingMySQLDatabase", sPrinted)
+            Else
+                Assert.Equal(NoSpace(sWanted), sPrinted)
+            End If
+            File.Delete(sPdf)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ANegativeTopOrBottomMarginStillFillsTheWindow()
+        Dim sShown As String = Nothing
+        UI.Run(Sub()
+                   UI.OnDialog = Sub(oDialog) sShown = oDialog.Controls.OfType(Of RichTextBoxPrintCtrl).Single.Text
+                   Call New Print_Window With {.TopMargin = -1, .BottomMargin = -0.5F}.Go(New C_Print_Source(New TextBox With {.Text = "Orders"}))
+               End Sub)
+        Assert.Equal("Orders", sShown)
+    End Sub
+
+    ''' <summary>A control's controls, and theirs.</summary>
+    Private Function AllControls(ByVal Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
     ''' <summary>Where each page the print window's text box gives ends, previewed as the window does.</summary>
     Private Function PageEnds(ByVal Text As RichTextBoxPrintCtrl) As List(Of Integer)
         Dim oEnds As New List(Of Integer)

@@ -28,6 +28,14 @@ Public Class RulesTests
     End Sub
 
     <Fact>
+    Public Sub QuotesComeBackAndLineFeedsStay()
+        Dim oStrings As New C_Strings
+        Dim sText As String = "Say ""hi""" & vbLf & "it's" & vbCrLf
+        Assert.Equal(sText, oStrings.ReinsertQuotes(oStrings.RemoveQuotes(sText)))
+        Assert.Equal("a" & vbLf & "b", oStrings.ReinsertQuotes("a" & vbLf & "b"))
+    End Sub
+
+    <Fact>
     Public Sub ListviewChecksUnchecksAndFillsTheResizedColumn()
         Dim oList As New ListView With {.CheckBoxes = True, .View = View.Details, .Width = 300}
         oList.Columns.Add("Name", 100)
