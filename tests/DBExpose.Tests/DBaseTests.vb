@@ -125,7 +125,7 @@ Public Class DBaseTests
                    Assert.StartsWith("Error: Unable to instantiate a dBase reader object", UI.LastDialog)
                End Sub)
         Out.CompileVB(Path.Combine(sOut, "Classes.vb"))
-        Out.Run("mcs", "-t:library -out:" & sOut & "/Tables.dll " & sOut & "/Tables.cs")
+        Out.CompileCS(Path.Combine(sOut, "Tables.cs"))
     End Sub
 
     <Fact>

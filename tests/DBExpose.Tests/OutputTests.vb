@@ -65,7 +65,7 @@ Public Class OutputTests
         Assert.StartsWith("using System;" & vbLf & "namespace Shop_Names" & vbLf & "{" & vbLf & "    class clsout_items", sCode)
         Assert.Contains("        private string col_Ship_Date = ""Ship Date"";", sCode)
         Assert.Contains("        { get {return col_Ship_Date; } }", sCode)
-        Out.Run("mcs", "-t:library -out:" & sFolder & "/Tables.dll " & sFolder & "/Tables.cs")
+        Out.CompileCS(Path.Combine(sFolder, "Tables.cs"))
         Assert.Contains("CSCNamespace=Shop Names", Out.Settings)
     End Sub
 
@@ -106,7 +106,7 @@ Public Class OutputTests
                       Assert.Equal(2, UI.Dialogs.Where(Function(d) d.Contains("PopulateDataTable method failed")).Count)
                   End Sub)
         Out.CompileVB(Path.Combine(sFolder, "Classes.vb"))
-        Out.Run("mcs", "-t:library -out:" & sFolder & "/Classes.dll " & sFolder & "/Classes.cs")
+        Out.CompileCS(Path.Combine(sFolder, "Classes.cs"))
     End Sub
 
     <Fact>
@@ -253,6 +253,11 @@ Friend Module Out
         Dim sVbc As String = Path.Combine(sSdk.Split("["c)(1).TrimEnd("]"c), sSdk.Split(" "c)(0), "Roslyn", "bincore", "vbc.dll")
         Run("dotnet", sVbc & " -nologo -t:library -sdkpath:" & Path.GetDirectoryName(GetType(Object).Assembly.Location) &
                    " -out:" & Path.ChangeExtension(FilePath, ".dll") & " " & FilePath)
+    End Sub
+
+    ''' <summary>Compiles a C# file into a library with Mono's mcs.</summary>
+    Friend Sub CompileCS(ByVal FilePath As String)
+        Run("mcs", "-t:library -out:" & Path.ChangeExtension(FilePath, ".dll") & " " & FilePath)
     End Sub
 
     ''' <summary>Runs a program and returns its output; the test fails when it ends with other than 0.</summary>

@@ -100,14 +100,7 @@ Public Class PrintTests
                       Assert.Equal({"Print Window", "", "Print"}, UI.Dialogs.Skip(3).Select(Function(d) d.Split(":"c)(0)))
                   End Sub)
 
-        ' The CUPS PDF printer writes the pages to ~/PDF a moment later.
-        Dim sPdf As String = Nothing
-        For i As Integer = 1 To 100
-            If Directory.Exists(sPdfFolder) Then sPdf = Directory.GetFiles(sPdfFolder).Except(sBefore).FirstOrDefault
-            If sPdf IsNot Nothing AndAlso File.ReadAllText(sPdf).Contains("%%EOF") Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
-        Assert.NotNull(sPdf)
+        Dim sPdf As String = NewPdf(sPdfFolder, sBefore)
         Assert.Contains("Pages:           2", Out.Run("pdfinfo", sPdf))
         Dim NoSpace = Function(sText As String) Text.RegularExpressions.Regex.Replace(sText, "\s", "")
         Assert.Equal(NoSpace(sShown), NoSpace(Out.Run("pdftotext", sPdf & " -")))
@@ -143,13 +136,7 @@ Public Class PrintTests
                           oMain.btnBuild.PerformClick()
                       End Sub)
 
-            Dim sPdf As String = Nothing
-            For i As Integer = 1 To 100
-                If Directory.Exists(sPdfFolder) Then sPdf = Directory.GetFiles(sPdfFolder).Except(sBefore).FirstOrDefault
-                If sPdf IsNot Nothing AndAlso File.ReadAllText(sPdf).Contains("%%EOF") Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
-            Assert.NotNull(sPdf)
+            Dim sPdf As String = NewPdf(sPdfFolder, sBefore)
             Assert.Contains("Pages:           1", Out.Run("pdfinfo", sPdf))
             Dim sPrinted As String = NoSpace(Out.Run("pdftotext", sPdf & " -"))
             If sRange = "Pa&ges" Then
@@ -177,6 +164,18 @@ Public Class PrintTests
     ''' <summary>A control's controls, and theirs.</summary>
     Private Function AllControls(ByVal Parent As Control) As IEnumerable(Of Control)
         Return Parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>The PDF that the CUPS PDF printer writes to PdfFolder a moment after a print, once complete.</summary>
+    Private Function NewPdf(ByVal PdfFolder As String, ByVal Before() As String) As String
+        Dim sPdf As String = Nothing
+        For i As Integer = 1 To 100
+            If Directory.Exists(PdfFolder) Then sPdf = Directory.GetFiles(PdfFolder).Except(Before).FirstOrDefault
+            If sPdf IsNot Nothing AndAlso File.ReadAllText(sPdf).Contains("%%EOF") Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.NotNull(sPdf)
+        Return sPdf
     End Function
 
     ''' <summary>Where each page the print window's text box gives ends, previewed as the window does.</summary>

@@ -116,7 +116,7 @@ Public Class SqlServerTests
                    Assert.Equal(2, UI.Dialogs.Where(Function(d) d.Contains("PopulateDataTable method failed")).Count)
                End Sub)
         Out.CompileVB(Path.Combine(sFolder, "Classes.vb"))
-        Out.Run("mcs", "-t:library -out:" & sFolder & "/Classes.dll " & sFolder & "/Classes.cs")
+        Out.CompileCS(Path.Combine(sFolder, "Classes.cs"))
     End Sub
 
     <Fact>
