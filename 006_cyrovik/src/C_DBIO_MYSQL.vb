@@ -211,14 +211,7 @@ Public Class C_DBIO_MYSQL
                     currentDataType = .Columns(icol).DataType.ToString()
                     currentEncClose = EnclosingCharacter(currentDataType)
 
-                    If IsDBNull(.Rows(lastRow)(icol)) Then
-                        writeThisValue = mtNULL
-                    ElseIf TypeOf .Rows(lastRow)(icol) Is Date Then
-                        writeThisValue = currentEncClose & CDate(.Rows(lastRow)(icol)).ToString(mtDATE_FORMAT, _
-                            Globalization.CultureInfo.InvariantCulture) & currentEncClose
-                    Else
-                        writeThisValue = currentEncClose & MySqlHelper.EscapeString(.Rows(lastRow)(icol).ToString()) & currentEncClose
-                    End If
+                    writeThisValue = ValueText(.Rows(lastRow)(icol), currentEncClose)
                     If writeThisValue.Length > 0 Then
                         sqlBuilder.Append(writeThisValue)
                     Else
@@ -423,16 +416,7 @@ Public Class C_DBIO_MYSQL
 
                     sqlBuilder.Append(mtEQUAL_SIGN)
                     encClose = EnclosingCharacter(.Columns(columnNum).DataType.ToString())
-                    If IsDBNull(.Rows(changedRow)(columnNum)) Then
-                        sqlBuilder.Append(mtNULL)
-                    ElseIf TypeOf .Rows(changedRow)(columnNum) Is Date Then
-                        sqlBuilder.Append(encClose & CDate(.Rows(changedRow)(columnNum)).ToString(mtDATE_FORMAT, _
-                            Globalization.CultureInfo.InvariantCulture) & encClose)
-                    Else
-                        sqlBuilder.Append(encClose)
-                        sqlBuilder.Append(MySqlHelper.EscapeString(.Rows(changedRow)(columnNum).ToString()))
-                        sqlBuilder.Append(encClose)
-                    End If
+                    sqlBuilder.Append(ValueText(.Rows(changedRow)(columnNum), encClose))
 
                     If columnNum < .Columns.Count - 1 Then
                         sqlBuilder.Append(mtCOMMA_AND_SPACE)
@@ -851,6 +835,21 @@ Public Class C_DBIO_MYSQL
         End If
 
         Return returnValue
+    End Function
+
+    Private Function ValueText(ByVal value As Object, ByVal encClose As String) As String
+
+        ' Returns a column value as it is written in an INSERT or UPDATE
+        ' statement: NULL for a null, a date in MySQL's own format,
+        ' anything else escaped, each inside the given enclosing character.
+
+        If IsDBNull(value) Then
+            Return mtNULL
+        ElseIf TypeOf value Is Date Then
+            Return encClose & CDate(value).ToString(mtDATE_FORMAT, Globalization.CultureInfo.InvariantCulture) & encClose
+        End If
+        Return encClose & MySqlHelper.EscapeString(value.ToString()) & encClose
+
     End Function
 
     Private Function EnclosingCharacter(ByVal dataType As String) As String
