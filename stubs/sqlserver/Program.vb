@@ -3,7 +3,7 @@
 ' No SQL Server can be had on the project's Linux machines, so this small TDS 7.4 server takes its
 ' place. It hands all the work to SQLite (Microsoft.Data.Sqlite): a database is a SQLite file, named
 ' by the client's Initial Catalog or AttachDBFilename. It supports only what the project sends
-' (see C_DBIO_SQL.vb and F_MDIMain.3.vb/.5.vb): SQL logins, SQL batches, sp_executesql RPCs with
+' (see C_DBIO_SQL.vb and F_MDIMain.Input.vb and F_MDIMain.Publish.vb): SQL logins, SQL batches, sp_executesql RPCs with
 ' typed parameters, the INFORMATION_SCHEMA.Tables query, SELECT TOP n, INSERT/UPDATE/DELETE with
 ' row counts, SET FMTONLY / NO_BROWSETABLE (SqlCommandBuilder's key info) and the SQL Express
 ' "User Instance" redirect that Mono's SqlClient performs. No TLS, no hardening.
