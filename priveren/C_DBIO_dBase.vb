@@ -1,5 +1,4 @@
 Imports System.Data.Odbc
-Imports System.Data.OleDb
 Imports System.IO
 Imports System.Text
 Imports System.Windows.Forms
