@@ -423,13 +423,13 @@ Public Class C_DBIO_dBase
 
         ElseIf _sqlString.Length > 0 Then
             Dim cb As OdbcCommandBuilder
-            Dim ds As OdbcDataAdapter
+            Dim adapter As OdbcDataAdapter
 
             Try
-                ds = New OdbcDataAdapter(_sqlString, dbConnectionString)
-                cb = New OdbcCommandBuilder(ds)
+                adapter = New OdbcDataAdapter(_sqlString, dbConnectionString)
+                cb = New OdbcCommandBuilder(adapter)
 
-                With ds
+                With adapter
                     reply = .Update(_dataTable)
 
                     .Dispose()
