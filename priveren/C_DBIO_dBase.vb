@@ -249,7 +249,7 @@ Public Class C_DBIO_dBase
             BuildSelectQuery()
         End If
 
-        Dim savedDataTable As New DataTable
+        Dim savedDataTable As DataTable
         savedDataTable = _dataTable.Copy()      '--Local copy of the DataTable containing the selected data we return to the caller
 
         Dim objConnection As OdbcConnection = Nothing
