@@ -282,7 +282,7 @@ Public Class C_DBIO_SQL
         End If
 
         'Save temporary references incase of errors.
-        Dim tempTable As New DataTable
+        Dim tempTable As DataTable
         Dim tempTableName As String
 
         tempTable = _dataTable.Copy()
@@ -692,7 +692,7 @@ Public Class C_DBIO_SQL
                 theConnection.Open()
 
                 'Populate the table.
-                Dim theCommand = New SqlCommand()
+                Dim theCommand As SqlCommand
                 theCommand = theConnection.CreateCommand()
                 theCommand.CommandText = SQL_AllTableSelect()
 
