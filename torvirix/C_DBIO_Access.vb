@@ -234,7 +234,6 @@ Public Class C_DBIO_Access
             Exit Function
         End If
 
-        saved_table = New DataTable
         saved_table = _dataTable.Copy()
 
         db_connection = Nothing
