@@ -280,7 +280,7 @@ Public Class C_DBIO_MYSQL
 
         ' Keep a copy of the current table so that it
         ' can be restored if the fill fails.
-        Dim currentTable As New DataTable()
+        Dim currentTable As DataTable
         currentTable = _dataTable.Copy()
 
         Dim connectionP As New MySqlConnection()
@@ -670,7 +670,7 @@ Public Class C_DBIO_MYSQL
             Try
                 cn.Open()
 
-                Dim cmd As New MySqlCommand()
+                Dim cmd As MySqlCommand
 
                 cmd = cn.CreateCommand()
                 cmd.CommandText = SQL_AllTableSelect()
