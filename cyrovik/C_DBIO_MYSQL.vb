@@ -664,7 +664,7 @@ Public Class C_DBIO_MYSQL
                 Return returnValue
             End If
 
-            Dim MmySchemaTable As New DataTable("Tables")
+            Dim schemaTable As New DataTable("Tables")
             Dim cn As New MySqlConnection(_ConnectionString)
 
             Try
@@ -674,7 +674,7 @@ Public Class C_DBIO_MYSQL
 
                 cmd = cn.CreateCommand()
                 cmd.CommandText = SQL_AllTableSelect()
-                MmySchemaTable.Load(cmd.ExecuteReader())
+                schemaTable.Load(cmd.ExecuteReader())
                 cn.Close()
                 cn.Dispose()
 
@@ -684,10 +684,10 @@ Public Class C_DBIO_MYSQL
                 cn.Dispose()
             End Try
 
-            ReDim returnValue(MmySchemaTable.Rows.Count - 1)
+            ReDim returnValue(schemaTable.Rows.Count - 1)
 
-            For i As Integer = 0 To MmySchemaTable.Rows.Count - 1
-                returnValue(i) = MmySchemaTable.Rows(i).Item(0).ToString
+            For i As Integer = 0 To schemaTable.Rows.Count - 1
+                returnValue(i) = schemaTable.Rows(i).Item(0).ToString
             Next
 
             Return returnValue
