@@ -920,15 +920,15 @@ Public Class C_DBIO_SQL
 
         'Parameter endIndex is the end of the remaining string.
 
-        Dim mastermasterTrunc As String = passedString
+        Dim truncated As String = passedString
 
         If endIndex > 0 And endIndex - 1 <= passedString.Length - 1 Then
             'Use the end index to remove all the characters
             ' after and including passedString.Substring(endIndex).
-            mastermasterTrunc = passedString.Substring(0, endIndex)
+            truncated = passedString.Substring(0, endIndex)
         End If
 
-        Return mastermasterTrunc
+        Return truncated
     End Function
     Private Sub SetConnectionString(ByVal ConnectionString As String)
         ' 2013-07-01.  Used when the programmer passes the connection string.
