@@ -49,7 +49,7 @@ Public Class C_DBIO_SQL
 
 
     '---------------------------------------------------------------------------
-    Sub New(ByVal _ConnectionString As String)
+    Sub New(ByVal ConnectionString As String)
         '2013-07-05.  Constructor.
 
         'This constructor, with a suitable parameter, would accept a connection string 
@@ -63,7 +63,7 @@ Public Class C_DBIO_SQL
         InitializeProperties()
 
         'Tell the SetConnectionString to assign the passed connection string.
-        SetConnectionString(_ConnectionString)
+        SetConnectionString(ConnectionString)
     End Sub
 
 
