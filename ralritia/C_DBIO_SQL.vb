@@ -266,9 +266,6 @@ Public Class C_DBIO_SQL
         '2013-08-06 Added optional parameter to control display of error message
 
 
-        'Compared with the DisplayError parameter when an error occurs.
-        Dim exitStatus As Boolean = True
-
         'Return value.
         Dim theResult As Boolean = False   'Return the completion status of the query.
 
@@ -348,7 +345,7 @@ Public Class C_DBIO_SQL
         Catch ex As Exception
             If DisplayError = False Then
                 _errorMsg = ex.Message
-            ElseIf DisplayError = exitStatus Then
+            ElseIf DisplayError = True Then
                 ShowError("PopulateDataTable method failed", ex, _sqlString)
             End If
 
