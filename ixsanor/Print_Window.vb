@@ -194,7 +194,7 @@ Public Class Print_Window
     '-------------------------------
     'close our print window
     '-------------------------------
-    Private Sub btnDone_Click(ByVal sender As System.Object, _
+    Private Sub btnClose_Click(ByVal sender As System.Object, _
                                             ByVal e As System.EventArgs) Handles btnClose.Click
         Me.Close()
     End Sub
