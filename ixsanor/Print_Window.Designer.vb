@@ -4,7 +4,7 @@ Partial Class Print_Window
     Private components As System.ComponentModel.IContainer
     Friend WithEvents btnPrint As System.Windows.Forms.Button
     Friend WithEvents btnClose As System.Windows.Forms.Button
-    Friend WithEvents Preview As System.Windows.Forms.Button
+    Friend WithEvents btnPreview As System.Windows.Forms.Button
     Friend WithEvents btnPageSetup As System.Windows.Forms.Button
     Friend WithEvents prtPreviewControl As System.Windows.Forms.PrintPreviewControl
     Friend WithEvents rtbText As ExtendedRichTextBox.RichTextBoxPrintCtrl
@@ -24,7 +24,7 @@ Partial Class Print_Window
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Print_Window))
         Me.btnPrint = New System.Windows.Forms.Button
         Me.btnClose = New System.Windows.Forms.Button
-        Me.Preview = New System.Windows.Forms.Button
+        Me.btnPreview = New System.Windows.Forms.Button
         Me.btnPageSetup = New System.Windows.Forms.Button
         Me.prtPreviewControl = New System.Windows.Forms.PrintPreviewControl
         Me.rtbText = New ExtendedRichTextBox.RichTextBoxPrintCtrl
@@ -57,17 +57,17 @@ Partial Class Print_Window
         Me.btnClose.Text = "Close"
         Me.btnClose.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
-        'Preview
+        'btnPreview
         '
-        Me.Preview.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Preview.Image = CType(resources.GetObject("Preview.Image"), System.Drawing.Image)
-        Me.Preview.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.Preview.Location = New System.Drawing.Point(393, 350)
-        Me.Preview.Name = "Preview"
-        Me.Preview.Size = New System.Drawing.Size(75, 24)
-        Me.Preview.TabIndex = 3
-        Me.Preview.Text = "Preview"
-        Me.Preview.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.btnPreview.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnPreview.Image = CType(resources.GetObject("btnPreview.Image"), System.Drawing.Image)
+        Me.btnPreview.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnPreview.Location = New System.Drawing.Point(393, 350)
+        Me.btnPreview.Name = "btnPreview"
+        Me.btnPreview.Size = New System.Drawing.Size(75, 24)
+        Me.btnPreview.TabIndex = 3
+        Me.btnPreview.Text = "Preview"
+        Me.btnPreview.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'btnPageSetup
         '
@@ -135,7 +135,7 @@ Partial Class Print_Window
         Me.Controls.Add(Me.rtbText)
         Me.Controls.Add(Me.prtPreviewControl)
         Me.Controls.Add(Me.btnPageSetup)
-        Me.Controls.Add(Me.Preview)
+        Me.Controls.Add(Me.btnPreview)
         Me.Controls.Add(Me.btnPrint)
         Me.Controls.Add(Me.btnClose)
         Me.MinimumSize = New System.Drawing.Size(652, 420)

@@ -158,8 +158,8 @@ Public Class Print_Window
     '-------------------------------
     'our preview Button as clicked
     '-------------------------------
-    Private Sub Preview_Click(ByVal sender As System.Object, _
-                                            ByVal e As System.EventArgs) Handles Preview.Click
+    Private Sub btnPreview_Click(ByVal sender As System.Object, _
+                                            ByVal e As System.EventArgs) Handles btnPreview.Click
         ' The document name is assigned to the print document here and before each print.
         _printDocument.DocumentName = _documentName
         ' Mono's preview leaves its own print controller on the document; putting the old one back
