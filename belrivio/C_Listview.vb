@@ -48,7 +48,7 @@ Public Class C_Listview
             ' Only a single selected row is moved; several selected rows return False.
             If LView.SelectedItems.Count = 1 Then
                 Dim RelIndex As Integer = 0
-                Dim RelActIndex As Integer = CInt(LView.SelectedIndices(0))
+                Dim RelActIndex As Integer = LView.SelectedIndices(0)
                 If MoveUp = False Then
                     ' The last row cannot move down and the first cannot move up; the offset stays
                     ' 0 and the function returns False.
@@ -93,7 +93,7 @@ Public Class C_Listview
             Next
             ' The other columns keep their widths, so with a view width of 500 and 200 taken by
             ' the rest this column becomes 278. ResizedColumn must be a valid column index.
-            .Columns(ResizedColumn).Width = CInt(.Width - recalcTotalSpace - 22)
+            .Columns(ResizedColumn).Width = .Width - recalcTotalSpace - 22
         End With
     End Sub
 End Class
