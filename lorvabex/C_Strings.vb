@@ -55,7 +55,6 @@ Public Class C_Strings
     End Function
 
     Public Function CountChar(ByVal InString As String, ByVal TargetChar As String, Optional ByVal CaseSensitive As Boolean = False) As Integer
-        Dim OperationSucceeded As Boolean = True
         Dim ReturnValue As Integer = 0
 
         If Not CaseSensitive Then
@@ -64,7 +63,7 @@ Public Class C_Strings
             ' digit is counted once.
             If Asc(TargetChar.ToLower) <> Asc(TargetChar.ToUpper) Then _
                 ReturnValue += CharCount(InString, TargetChar.ToLower)
-        ElseIf CaseSensitive = OperationSucceeded Then
+        ElseIf CaseSensitive Then
             ReturnValue = CharCount(InString, TargetChar)
         End If
 
