@@ -190,10 +190,9 @@ Public Class C_Strings
 
         'find the locations of the split characters.
         Dim Locations(-1) As Integer
-        ReDim Locations(CInt(-1))
         For I As Integer = 0 To InString.Length - SplitChars.Length
             If InString.Substring(I, SplitChars.Length) = SplitChars Then
-                ReDim Preserve Locations(CInt(Locations.GetUpperBound(0) + 1))
+                ReDim Preserve Locations(Locations.GetUpperBound(0) + 1)
                 Locations(Locations.GetUpperBound(0)) = I
 
                 ' Jumps past the match so occurrences never overlap, e.g. "aaa" split on "aa"
@@ -304,7 +303,7 @@ Public Class C_Strings
     Public Sub AddStringToArray(ByRef StringArray() As String, ByVal NewElement As String)
         Try
             ' An array declared with upper bound -1 grows to one element on the first call.
-            ReDim Preserve StringArray(CInt(StringArray.GetUpperBound(0) + 1))
+            ReDim Preserve StringArray(StringArray.GetUpperBound(0) + 1)
             StringArray(StringArray.GetUpperBound(0)) = NewElement
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
