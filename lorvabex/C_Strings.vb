@@ -284,8 +284,8 @@ Public Class C_Strings
     Public Function ReinsertSpecialChar(ByVal InString As String, _
                                         Optional ByVal IncludeCommas As Boolean = True) As String
         ' Reverses RemoveSpecialChar; IncludeCommas must match the value used there.
-        ReinsertSpecialChar = InString.Replace(Chr(14), """")
-        If IncludeCommas Then ReinsertSpecialChar = ReinsertSpecialChar.Replace(Chr(12), ",")
+        ReinsertSpecialChar = InString.Replace(Chr(14), strDOUBLE_QUOTES)
+        If IncludeCommas Then ReinsertSpecialChar = ReinsertSpecialChar.Replace(Chr(12), strCOMMA)
         ReinsertSpecialChar = ReinsertSpecialChar.Replace(Chr(15), vbCr)
         ReinsertSpecialChar = ReinsertSpecialChar.Replace(Chr(16), vbLf)
     End Function
@@ -294,8 +294,8 @@ Public Class C_Strings
                                       Optional ByVal IncludeCommas As Boolean = True) As String
         ' Text that already holds Chr(12), Chr(14), Chr(15) or Chr(16) won't come back unchanged
         ' from ReinsertSpecialChar.
-        RemoveSpecialChar = InString.Replace("""", Chr(14))
-        If IncludeCommas Then RemoveSpecialChar = RemoveSpecialChar.Replace(",", Chr(12))
+        RemoveSpecialChar = InString.Replace(strDOUBLE_QUOTES, Chr(14))
+        If IncludeCommas Then RemoveSpecialChar = RemoveSpecialChar.Replace(strCOMMA, Chr(12))
         RemoveSpecialChar = RemoveSpecialChar.Replace(vbCr, Chr(15))
         RemoveSpecialChar = RemoveSpecialChar.Replace(vbLf, Chr(16))
     End Function
