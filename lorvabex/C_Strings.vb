@@ -55,7 +55,6 @@ Public Class C_Strings
     End Function
 
     Public Function CountChar(ByVal InString As String, ByVal TargetChar As String, Optional ByVal CaseSensitive As Boolean = False) As Integer
-        Dim OperationSucceeded As Boolean = True
         Dim ReturnValue As Integer = 0
 
         If Not CaseSensitive Then
@@ -64,7 +63,7 @@ Public Class C_Strings
             ' digit is counted once.
             If Asc(TargetChar.ToLower) <> Asc(TargetChar.ToUpper) Then _
                 ReturnValue += CharCount(InString, TargetChar.ToLower)
-        ElseIf CaseSensitive = OperationSucceeded Then
+        ElseIf CaseSensitive Then
             ReturnValue = CharCount(InString, TargetChar)
         End If
 
@@ -191,10 +190,9 @@ Public Class C_Strings
 
         'find the locations of the split characters.
         Dim Locations(-1) As Integer
-        ReDim Locations(CInt(-1))
         For I As Integer = 0 To InString.Length - SplitChars.Length
             If InString.Substring(I, SplitChars.Length) = SplitChars Then
-                ReDim Preserve Locations(CInt(Locations.GetUpperBound(0) + 1))
+                ReDim Preserve Locations(Locations.GetUpperBound(0) + 1)
                 Locations(Locations.GetUpperBound(0)) = I
 
                 ' Jumps past the match so occurrences never overlap, e.g. "aaa" split on "aa"
@@ -286,8 +284,8 @@ Public Class C_Strings
     Public Function ReinsertSpecialChar(ByVal InString As String, _
                                         Optional ByVal IncludeCommas As Boolean = True) As String
         ' Reverses RemoveSpecialChar; IncludeCommas must match the value used there.
-        ReinsertSpecialChar = InString.Replace(Chr(14), """")
-        If IncludeCommas Then ReinsertSpecialChar = ReinsertSpecialChar.Replace(Chr(12), ",")
+        ReinsertSpecialChar = InString.Replace(Chr(14), strDOUBLE_QUOTES)
+        If IncludeCommas Then ReinsertSpecialChar = ReinsertSpecialChar.Replace(Chr(12), strCOMMA)
         ReinsertSpecialChar = ReinsertSpecialChar.Replace(Chr(15), vbCr)
         ReinsertSpecialChar = ReinsertSpecialChar.Replace(Chr(16), vbLf)
     End Function
@@ -296,8 +294,8 @@ Public Class C_Strings
                                       Optional ByVal IncludeCommas As Boolean = True) As String
         ' Text that already holds Chr(12), Chr(14), Chr(15) or Chr(16) won't come back unchanged
         ' from ReinsertSpecialChar.
-        RemoveSpecialChar = InString.Replace("""", Chr(14))
-        If IncludeCommas Then RemoveSpecialChar = RemoveSpecialChar.Replace(",", Chr(12))
+        RemoveSpecialChar = InString.Replace(strDOUBLE_QUOTES, Chr(14))
+        If IncludeCommas Then RemoveSpecialChar = RemoveSpecialChar.Replace(strCOMMA, Chr(12))
         RemoveSpecialChar = RemoveSpecialChar.Replace(vbCr, Chr(15))
         RemoveSpecialChar = RemoveSpecialChar.Replace(vbLf, Chr(16))
     End Function
@@ -305,7 +303,7 @@ Public Class C_Strings
     Public Sub AddStringToArray(ByRef StringArray() As String, ByVal NewElement As String)
         Try
             ' An array declared with upper bound -1 grows to one element on the first call.
-            ReDim Preserve StringArray(CInt(StringArray.GetUpperBound(0) + 1))
+            ReDim Preserve StringArray(StringArray.GetUpperBound(0) + 1)
             StringArray(StringArray.GetUpperBound(0)) = NewElement
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
