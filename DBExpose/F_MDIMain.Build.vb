@@ -1,11 +1,7 @@
 Imports DBExpose.M_Common
 Imports System.Drawing
 Imports System.Data
-Imports System.Data.OleDb
-Imports System.Data.SqlClient
 Imports System.Data.Odbc
-
-Imports MySql.Data.MySqlClient
 
 Imports System.IO
 

@@ -5,13 +5,10 @@ Option Infer Off
 Imports System.IO
 Imports System.Data.SqlClient
 Imports MySql.Data.MySqlClient
-Imports lorvaBex
 Imports tgs_bubblesort
 Imports torvirix
 Imports tgs_folders_and_files
-Imports cyrovik
 Imports ralritia
-Imports ixsanor
 Imports tgs_stringbuilder
 Imports belrivio
 

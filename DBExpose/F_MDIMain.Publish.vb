@@ -1,8 +1,3 @@
-Imports System.Windows.Forms.Form
-Imports MySql.Data.MySqlClient
-Imports Microsoft.Win32
-Imports System.Drawing.Printing
-
 Imports oMyStringBuilder = tgs_stringbuilder.C_StringBuilder
 Imports oMyDBAccess = torvirix.C_DBIO_Access
 Imports oMySQL = cyrovik.C_DBIO_MYSQL
