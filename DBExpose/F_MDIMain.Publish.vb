@@ -1,7 +1,7 @@
-Imports oMyStringBuilder = tgs_stringbuilder.C_StringBuilder
-Imports oMyDBAccess = torvirix.C_DBIO_Access
-Imports oMySQL = cyrovik.C_DBIO_MYSQL
-Imports oMyMSSQL = ralritia.C_DBIO_SQL
+Imports tgs_stringbuilder
+Imports torvirix
+Imports cyrovik
+Imports ralritia
 
 
 Partial Public Class F_MDIMain
@@ -30,7 +30,7 @@ Partial Public Class F_MDIMain
 			Case CheckState.Unchecked : RegionStmts = False
 		End Select
 
-		Dim oDB As oMyDBAccess
+		Dim oDB As C_DBIO_Access
 
 		' File.CreateText overwrites an existing file, so each run replaces the whole output.
 		sw = IO.File.CreateText(FilePath)
@@ -42,7 +42,7 @@ Partial Public Class F_MDIMain
 		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 
-			oDB = New oMyDBAccess(Me.txtAccess_DatabasePath.Text, Me.txtAccess_Password.Text)
+			oDB = New C_DBIO_Access(Me.txtAccess_DatabasePath.Text, Me.txtAccess_Password.Text)
 			' Only the column names are used, so reading a single row keeps the query small.
 			oDB.SQLTop = 1
 			oDB.DatabaseTableName(True) = strTableName
@@ -106,7 +106,7 @@ Partial Public Class F_MDIMain
 			Case CheckState.Unchecked : RegionStmts = False
 		End Select
 
-		Dim oDB As oMyDBAccess
+		Dim oDB As C_DBIO_Access
 
 		sw = IO.File.CreateText(FilePath)
 		sw.WriteLine("Module " & ModuleName)
@@ -118,7 +118,7 @@ Partial Public Class F_MDIMain
 		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text				'---Retrieve just the table name
 
-			oDB = New oMyDBAccess(Me.txtAccess_DatabasePath.Text, Me.txtAccess_Password.Text)
+			oDB = New C_DBIO_Access(Me.txtAccess_DatabasePath.Text, Me.txtAccess_Password.Text)
 			oDB.SQLTop = 1
 			oDB.DatabaseTableName(True) = strTableName
 			If oDB.PopulateDataTable(True) Then
@@ -159,7 +159,7 @@ Partial Public Class F_MDIMain
 		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 
-			Dim oDB As oMyMSSQL = New oMyMSSQL(ConnectionString)
+			Dim oDB As C_DBIO_SQL = New C_DBIO_SQL(ConnectionString)
 			oDB.SQLTop = 1
 			oDB.DatabaseTableName(True) = strTableName
 			If oDB.PopulateDataTable(True) Then
@@ -183,7 +183,7 @@ Partial Public Class F_MDIMain
 				Next
 
 				' Writes the four-space-indented brace that closes this table's class.
-				Dim oMySB As New oMyStringBuilder()
+				Dim oMySB As New C_StringBuilder()
 				With oMySB
 					.AppendString("    ")
 					.AppendString("}")
@@ -218,7 +218,7 @@ Partial Public Class F_MDIMain
 		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 
-			Dim oDB As oMyMSSQL = New oMyMSSQL(ConnectionString)
+			Dim oDB As C_DBIO_SQL = New C_DBIO_SQL(ConnectionString)
 			oDB.SQLTop = 1
 			oDB.DatabaseTableName(True) = strTableName
 			If oDB.PopulateDataTable(True) Then
@@ -281,7 +281,7 @@ Partial Public Class F_MDIMain
 		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text				'---Retrieve just the table name
 
-			Dim oDB As oMyMSSQL = New oMyMSSQL(ConnectionString)
+			Dim oDB As C_DBIO_SQL = New C_DBIO_SQL(ConnectionString)
 			oDB.SQLTop = 1
 			oDB.DatabaseTableName(True) = strTableName
 			If oDB.PopulateDataTable(True) Then
@@ -316,9 +316,9 @@ Partial Public Class F_MDIMain
 			strTableName = lvi.SubItems.Item(0).Text
 
 			' SelectedItem must be set; with no database chosen, ToString on Nothing throws a
-			' NullReferenceException. A new oMySQL object is built for each table from the current
+			' NullReferenceException. A new C_DBIO_MYSQL object is built for each table from the current
 			' form fields.
-			Dim oDB As oMySQL = New oMySQL(Me.txtMySQL_Server.Text, Me.cmbMySQL_Databases.SelectedItem.ToString, Me.txtMySQL_UserID.Text, Me.txtMySQL_Password.Text)
+			Dim oDB As C_DBIO_MYSQL = New C_DBIO_MYSQL(Me.txtMySQL_Server.Text, Me.cmbMySQL_Databases.SelectedItem.ToString, Me.txtMySQL_UserID.Text, Me.txtMySQL_Password.Text)
 			oDB.SQLLimit = 1
 			oDB.DatabaseTableName(True) = strTableName
 			If oDB.PopulateDataTable(True) Then
@@ -341,7 +341,7 @@ Partial Public Class F_MDIMain
 					Me.CSColumnNameProperty(Me.txtCSCColumnPrefix.Text, oDB.TableColumnNames(x).Replace(" ", "_"))
 				Next
 
-				Dim oMySB As New oMyStringBuilder()
+				Dim oMySB As New C_StringBuilder()
 				With oMySB
 					.AppendString("    ")
 					.AppendString("}")
@@ -374,7 +374,7 @@ Partial Public Class F_MDIMain
 		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text
 
-			Dim oDB As oMySQL = New oMySQL(Me.txtMySQL_Server.Text, Me.cmbMySQL_Databases.SelectedItem.ToString, Me.txtMySQL_UserID.Text, Me.txtMySQL_Password.Text)
+			Dim oDB As C_DBIO_MYSQL = New C_DBIO_MYSQL(Me.txtMySQL_Server.Text, Me.cmbMySQL_Databases.SelectedItem.ToString, Me.txtMySQL_UserID.Text, Me.txtMySQL_Password.Text)
 			oDB.SQLLimit = 1
 			oDB.DatabaseTableName(True) = strTableName
 			If oDB.PopulateDataTable(True) Then
@@ -436,7 +436,7 @@ Partial Public Class F_MDIMain
 		For Each lvi As ListViewItem In Me.lvwTables.CheckedItems	'---For each checked table in the table list view
 			strTableName = lvi.SubItems.Item(0).Text				'---Retrieve just the table name
 
-			Dim oDB As oMySQL = New oMySQL(Me.txtMySQL_Server.Text, Me.cmbMySQL_Databases.SelectedItem.ToString, Me.txtMySQL_UserID.Text, Me.txtMySQL_Password.Text)
+			Dim oDB As C_DBIO_MYSQL = New C_DBIO_MYSQL(Me.txtMySQL_Server.Text, Me.cmbMySQL_Databases.SelectedItem.ToString, Me.txtMySQL_UserID.Text, Me.txtMySQL_Password.Text)
 			oDB.SQLLimit = 1		'-- Need to do limit to write the constants out faster
 			oDB.DatabaseTableName(True) = strTableName
 			If oDB.PopulateDataTable(True) Then
@@ -503,7 +503,7 @@ Partial Public Class F_MDIMain
 				For x As Integer = 0 To sCols.GetUpperBound(0)
 					Me.CSColumnNameProperty(Me.txtCSCColumnPrefix.Text, sCols(x).Replace(" ", "_"))
 				Next
-				Dim oMySB As New oMyStringBuilder()
+				Dim oMySB As New C_StringBuilder()
 				With oMySB
 					.AppendString("    ")
 					.AppendString("}")
@@ -643,7 +643,7 @@ Partial Public Class F_MDIMain
 	Private Function RegionStatement( _
 	 ByVal TableName As String) As String
 
-		Dim oMySB As New oMyStringBuilder
+		Dim oMySB As New C_StringBuilder
 
 		With oMySB
 			.AppendString("#Region ")
