@@ -24,10 +24,10 @@ Partial Public Class F_MDIMain
 
     Private Sub splLeft_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles splLeft.LocationChanged
 
-        Dim belriVio As New belrivio.C_Listview
+        Dim aoLV As New C_Listview
 
         ' The first column of the table list is resized every time the splitter moves.
-        belriVio.ResizeColumn(Me.lvwTables, 0)
+        aoLV.ResizeColumn(Me.lvwTables, 0)
 
     End Sub
 
