@@ -125,7 +125,7 @@ Partial Public Class F_MDIMain
                 cmbMySQL_Databases.Items.Clear()
 
                 txtMySQL_Server.Text = AppINIValues.MySQLServer
-                txtMySQL_UserID.Text = CStr(AppINIValues.MySQLUserID)
+                txtMySQL_UserID.Text = AppINIValues.MySQLUserID
                 SetPasswordChar(txtMySQL_Password)
                 ' Only Checked restores the saved password; Unchecked or Indeterminate leaves the
                 ' box empty.
