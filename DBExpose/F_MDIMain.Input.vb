@@ -449,8 +449,6 @@ Partial Public Class F_MDIMain
         ' Get a list of all user database table names within this database...
 
         SQLConn = New SqlConnection(SQLConnString())
-        SQLCom = New SqlCommand
-
         SQLCom = SQLConn.CreateCommand
         ' Only BASE TABLE rows are returned, so views are not listed.
         SQLCom.CommandText = "SELECT TABLE_NAME FROM   INFORMATION_SCHEMA.Tables WHERE  TABLE_TYPE = 'BASE TABLE'"
@@ -999,7 +997,6 @@ Partial Public Class F_MDIMain
 
         FullNames = New DataTable("Tables")
 
-        DBCommand = New MySqlCommand
         DBCommand = moMySQL_DBConn.CreateCommand
         ' SHOW TABLES runs on the shared connection opened by MySQLConnect. It lists the tables of
         ' whichever database that connection was last switched to.
@@ -1093,8 +1090,6 @@ Partial Public Class F_MDIMain
             MySQL_DBConn.Open()
 
             FullNames = New DataTable("Columns")
-
-            DBCommand = New MySqlCommand
 
             DBCommand = MySQL_DBConn.CreateCommand
             ' The filter is on TABLE_NAME in the database chosen in the combo box. The names go
