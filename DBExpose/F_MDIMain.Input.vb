@@ -429,7 +429,7 @@ Partial Public Class F_MDIMain
         Dim SQLConn As SqlConnection
         Dim SQLCom As SqlCommand
         Dim SortFullNames As tgs_bubblesort.C_String_Sort_ASC
-        Dim DataSet As DataTable
+        Dim FullNames As DataTable
         Dim sbMsgBuilder As C_StringBuilder
         Dim sTableNames() As String
         Dim sTableNamesLC() As String
@@ -475,10 +475,10 @@ Partial Public Class F_MDIMain
 
         End Try
 
-        DataSet = New DataTable("Tables")
+        FullNames = New DataTable("Tables")
 
         Try
-            DataSet.Load(SQLCom.ExecuteReader())
+            FullNames.Load(SQLCom.ExecuteReader())
         Catch ex As Exception
 
             sbMsgBuilder = New C_StringBuilder()
@@ -507,19 +507,19 @@ Partial Public Class F_MDIMain
 
         ' With no rows iUpper is -1, so ReDim gives empty arrays and both loops are skipped. The
         ' Count check below then avoids selecting an item that does not exist.
-        iUpper = DataSet.Rows.Count - 1
+        iUpper = FullNames.Rows.Count - 1
         ReDim sTableNames(iUpper)
         ReDim sTableNamesLC(iUpper)
 
         ' Convert the results to an array...
         For iLoop = 0 To iUpper
 
-            sTableNames(iLoop) = DataSet.Rows(iLoop).Item(0).ToString
+            sTableNames(iLoop) = FullNames.Rows(iLoop).Item(0).ToString
             sTableNamesLC(iLoop) = sTableNames(iLoop).ToLower
 
         Next
 
-        DataSet = Nothing
+        FullNames = Nothing
 
         ' Sort them into Ascending order (Ignore case)...
         SortFullNames = New C_String_Sort_ASC()
