@@ -107,7 +107,7 @@ Partial Class F_MDIMain
         Me.txtCSCFilename = New System.Windows.Forms.TextBox()
         Me.lblCSCNameForFile = New System.Windows.Forms.Label()
         Me.txtCSCColumnPrefix = New System.Windows.Forms.TextBox()
-        Me.Label10 = New System.Windows.Forms.Label()
+        Me.lblCSCColumns = New System.Windows.Forms.Label()
         Me.txtCSCTablePrefix = New System.Windows.Forms.TextBox()
         Me.lblCSCTables = New System.Windows.Forms.Label()
         Me.btnCSCBrowse = New System.Windows.Forms.Button()
@@ -1142,7 +1142,7 @@ Partial Class F_MDIMain
         Me.tpgCSharpClass.Controls.Add(Me.txtCSCFilename)
         Me.tpgCSharpClass.Controls.Add(Me.lblCSCNameForFile)
         Me.tpgCSharpClass.Controls.Add(Me.txtCSCColumnPrefix)
-        Me.tpgCSharpClass.Controls.Add(Me.Label10)
+        Me.tpgCSharpClass.Controls.Add(Me.lblCSCColumns)
         Me.tpgCSharpClass.Controls.Add(Me.txtCSCTablePrefix)
         Me.tpgCSharpClass.Controls.Add(Me.lblCSCTables)
         Me.tpgCSharpClass.Controls.Add(Me.btnCSCBrowse)
@@ -1227,14 +1227,14 @@ Partial Class F_MDIMain
         Me.txtCSCColumnPrefix.Size = New System.Drawing.Size(70, 20)
         Me.txtCSCColumnPrefix.TabIndex = 5
         '
-        'Label10
+        'lblCSCColumns
         '
-        Me.Label10.AutoSize = True
-        Me.Label10.Location = New System.Drawing.Point(61, 116)
-        Me.Label10.Name = "Label10"
-        Me.Label10.Size = New System.Drawing.Size(47, 13)
-        Me.Label10.TabIndex = 61
-        Me.Label10.Text = "Columns"
+        Me.lblCSCColumns.AutoSize = True
+        Me.lblCSCColumns.Location = New System.Drawing.Point(61, 116)
+        Me.lblCSCColumns.Name = "lblCSCColumns"
+        Me.lblCSCColumns.Size = New System.Drawing.Size(47, 13)
+        Me.lblCSCColumns.TabIndex = 61
+        Me.lblCSCColumns.Text = "Columns"
         '
         'txtCSCTablePrefix
         '

@@ -30,7 +30,7 @@ Partial Public Class F_MDIMain
     Friend WithEvents lblVBCFolder As System.Windows.Forms.Label
     Friend WithEvents txtCSCFilename As System.Windows.Forms.TextBox
     Friend WithEvents txtCSCColumnPrefix As System.Windows.Forms.TextBox
-    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents lblCSCColumns As System.Windows.Forms.Label
     Friend WithEvents txtCSCTablePrefix As System.Windows.Forms.TextBox
     Friend WithEvents lblCSCTables As System.Windows.Forms.Label
     Friend WithEvents btnCSCBrowse As System.Windows.Forms.Button
