@@ -364,7 +364,7 @@ Partial Public Class F_MDIMain
 
     End Sub
 
-    Private Sub btnCheck_Click(sender As Object, _
+    Private Sub btnCheckAll_Click(sender As Object, _
                          e As System.EventArgs) _
                      Handles btnCheckAll.Click
 
