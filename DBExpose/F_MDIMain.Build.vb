@@ -530,7 +530,7 @@ Partial Public Class F_MDIMain
 				Case 1 : .AppendString("Private")
 				Case 2 : .AppendString("Friend")
 			End Select
-			.appendstring(" Const ")
+			.AppendString(" Const ")
 
 
 			.AppendString(ConstantPrefix)
