@@ -1,11 +1,7 @@
 Imports DBExpose.M_Common
 Imports System.Drawing
 Imports System.Data
-Imports System.Data.OleDb
-Imports System.Data.SqlClient
 Imports System.Data.Odbc
-
-Imports MySql.Data.MySqlClient
 
 Imports System.IO
 
@@ -534,7 +530,7 @@ Partial Public Class F_MDIMain
 				Case 1 : .AppendString("Private")
 				Case 2 : .AppendString("Friend")
 			End Select
-			.appendstring(" Const ")
+			.AppendString(" Const ")
 
 
 			.AppendString(ConstantPrefix)

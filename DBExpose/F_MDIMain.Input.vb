@@ -5,13 +5,10 @@ Option Infer Off
 Imports System.IO
 Imports System.Data.SqlClient
 Imports MySql.Data.MySqlClient
-Imports lorvaBex
 Imports tgs_bubblesort
 Imports torvirix
 Imports tgs_folders_and_files
-Imports cyrovik
 Imports ralritia
-Imports ixsanor
 Imports tgs_stringbuilder
 Imports belrivio
 
@@ -27,10 +24,10 @@ Partial Public Class F_MDIMain
 
     Private Sub splLeft_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles splLeft.LocationChanged
 
-        Dim belriVio As New belrivio.C_Listview
+        Dim aoLV As New C_Listview
 
         ' The first column of the table list is resized every time the splitter moves.
-        belriVio.ResizeColumn(Me.lvwTables, 0)
+        aoLV.ResizeColumn(Me.lvwTables, 0)
 
     End Sub
 
@@ -128,7 +125,7 @@ Partial Public Class F_MDIMain
                 cmbMySQL_Databases.Items.Clear()
 
                 txtMySQL_Server.Text = AppINIValues.MySQLServer
-                txtMySQL_UserID.Text = CStr(AppINIValues.MySQLUserID)
+                txtMySQL_UserID.Text = AppINIValues.MySQLUserID
                 SetPasswordChar(txtMySQL_Password)
                 ' Only Checked restores the saved password; Unchecked or Indeterminate leaves the
                 ' box empty.
@@ -432,7 +429,7 @@ Partial Public Class F_MDIMain
         Dim SQLConn As SqlConnection
         Dim SQLCom As SqlCommand
         Dim SortFullNames As tgs_bubblesort.C_String_Sort_ASC
-        Dim DataSet As DataTable
+        Dim FullNames As DataTable
         Dim sbMsgBuilder As C_StringBuilder
         Dim sTableNames() As String
         Dim sTableNamesLC() As String
@@ -452,8 +449,6 @@ Partial Public Class F_MDIMain
         ' Get a list of all user database table names within this database...
 
         SQLConn = New SqlConnection(SQLConnString())
-        SQLCom = New SqlCommand
-
         SQLCom = SQLConn.CreateCommand
         ' Only BASE TABLE rows are returned, so views are not listed.
         SQLCom.CommandText = "SELECT TABLE_NAME FROM   INFORMATION_SCHEMA.Tables WHERE  TABLE_TYPE = 'BASE TABLE'"
@@ -480,10 +475,10 @@ Partial Public Class F_MDIMain
 
         End Try
 
-        DataSet = New DataTable("Tables")
+        FullNames = New DataTable("Tables")
 
         Try
-            DataSet.Load(SQLCom.ExecuteReader())
+            FullNames.Load(SQLCom.ExecuteReader())
         Catch ex As Exception
 
             sbMsgBuilder = New C_StringBuilder()
@@ -512,19 +507,19 @@ Partial Public Class F_MDIMain
 
         ' With no rows iUpper is -1, so ReDim gives empty arrays and both loops are skipped. The
         ' Count check below then avoids selecting an item that does not exist.
-        iUpper = DataSet.Rows.Count - 1
+        iUpper = FullNames.Rows.Count - 1
         ReDim sTableNames(iUpper)
         ReDim sTableNamesLC(iUpper)
 
         ' Convert the results to an array...
         For iLoop = 0 To iUpper
 
-            sTableNames(iLoop) = DataSet.Rows(iLoop).Item(0).ToString
+            sTableNames(iLoop) = FullNames.Rows(iLoop).Item(0).ToString
             sTableNamesLC(iLoop) = sTableNames(iLoop).ToLower
 
         Next
 
-        DataSet = Nothing
+        FullNames = Nothing
 
         ' Sort them into Ascending order (Ignore case)...
         SortFullNames = New C_String_Sort_ASC()
@@ -1002,7 +997,6 @@ Partial Public Class F_MDIMain
 
         FullNames = New DataTable("Tables")
 
-        DBCommand = New MySqlCommand
         DBCommand = moMySQL_DBConn.CreateCommand
         ' SHOW TABLES runs on the shared connection opened by MySQLConnect. It lists the tables of
         ' whichever database that connection was last switched to.
@@ -1096,8 +1090,6 @@ Partial Public Class F_MDIMain
             MySQL_DBConn.Open()
 
             FullNames = New DataTable("Columns")
-
-            DBCommand = New MySqlCommand
 
             DBCommand = MySQL_DBConn.CreateCommand
             ' The filter is on TABLE_NAME in the database chosen in the combo box. The names go
