@@ -50,7 +50,7 @@ Public Class F_Options
     ''' Both prefixes are checked before any setting is assigned, so a rejected OK changes nothing
     ''' and leaves the dialog open.
     ''' </summary>
-    Private Sub btnClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
         Dim msg As String
 
@@ -114,7 +114,7 @@ Public Class F_Options
     ''' <summary>
     ''' Closes without calling WriteINI, so edits made in the dialog are not saved.
     ''' </summary>
-    Private Sub btnExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
         'close this form
         Me.Close()
