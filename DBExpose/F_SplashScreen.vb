@@ -11,7 +11,7 @@ Public Class F_SplashScreen
 
 #Region "form event procedures"
 
-    Private Sub F_Splash_Screen_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub F_SplashScreen_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         With My.Application.Info
             lblCopyright.Text = .Copyright & " All rights reserved."
         End With
@@ -29,7 +29,7 @@ Public Class F_SplashScreen
 
     End Sub
 
-    Private Sub F_Splash_Screen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Click
+    Private Sub F_SplashScreen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Click
 
         CloseForm()
 
