@@ -1,9 +1,3 @@
-#Region "imports"
-
-Imports belrivio
-
-#End Region
-
 Public Class F_Options
 
 #Region "form event procedures"
