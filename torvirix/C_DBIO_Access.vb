@@ -132,7 +132,6 @@ Public Class C_DBIO_Access
         Dim sql As String
         Dim sql_insert As System.Text.StringBuilder
         Dim success As Boolean
-        Dim value_string As String
         Dim enclosing_character As String
         Dim value As String
         Dim col_name As String
@@ -169,7 +168,6 @@ Public Class C_DBIO_Access
             sql_insert.Append(mtRIGHT_PAREN)
             sql_insert.Append(mtINSERT_VALUES)
 
-            value_string = ""
             data_type = ""
             enclosing_character = ""
 
